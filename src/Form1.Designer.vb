@@ -1,5 +1,21 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class Form1
     Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -856,4 +872,33 @@ Partial Class Form1
         PerformLayout()
     End Sub
 
+    Friend WithEvents ToolStripNew As ToolStripButton
+    Friend WithEvents ToolStripBFDDesigner As ToolStripButton
+    Friend WithEvents ToolStripUnits As ToolStripButton
+    Friend WithEvents ToolStripThroughput As ToolStripButton
+    Friend WithEvents ToolStripAnalyzeIngredients As ToolStripButton
+    Friend WithEvents ToolStripAnlzPack As ToolStripButton
+    Friend WithEvents ToolStripPrice As ToolStripButton
+    Friend WithEvents ToolStripInflation As ToolStripButton
+    Friend WithEvents ToolStripEquipment As ToolStripButton
+    Friend WithEvents ToolStripIE As ToolStripButton
+    Friend WithEvents ToolStripINV As ToolStripButton
+    Friend WithEvents InflationAnalysisToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SimulationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents pnlFinance As Panel
+    Friend WithEvents pnlProperties As Panel
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents lblFinance As Label
+    Friend WithEvents lblProps As Label
+    Friend WithEvents lblPropsTitle As Label
+    Friend WithEvents lblDiagram As Label
+    Friend WithEvents lblUO As Label
+    Friend WithEvents lblVolume As Label
+    Friend WithEvents lblProcessName As Label
+    Friend WithEvents lblProductName As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents ListBox1 As ListBox
+    Friend WithEvents ColDescription As DataGridViewTextBoxColumn
+    Friend WithEvents ColumnAmount As DataGridViewTextBoxColumn
 End Class

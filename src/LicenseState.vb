@@ -34,7 +34,7 @@ Friend Module LicenseState
 
         ' For example, "ST, ai,,INV" gives ST, ai and INV; the set ignores case, so HasAI is True
         ' and duplicates collapse.
-        Dim parts = featuresText.Split(","c, StringSplitOptions.RemoveEmptyEntries)
+        Dim parts = featuresText.Split({","c}, StringSplitOptions.RemoveEmptyEntries)
         For Each p In parts
             Dim code = p.Trim()
             If code <> "" Then

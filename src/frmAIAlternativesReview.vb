@@ -74,9 +74,9 @@ Public Class frmAIAlternativesReview
                 .DisplayMember = "Value",
                 .ValueMember = "Key",
                 .DataSource = New List(Of KeyValuePair(Of Integer, String))({
-                    New KeyValuePair(Of Integer, String)(2, $"Alt 2 – {CurrentSummary.GetValueOrDefault(2, "(empty)")}"),
-                    New KeyValuePair(Of Integer, String)(3, $"Alt 3 – {CurrentSummary.GetValueOrDefault(3, "(empty)")}"),
-                    New KeyValuePair(Of Integer, String)(4, $"Alt 4 – {CurrentSummary.GetValueOrDefault(4, "(empty)")}")
+                    New KeyValuePair(Of Integer, String)(2, $"Alt 2 – {If(CurrentSummary.ContainsKey(2), CurrentSummary(2), "(empty)")}"),
+                    New KeyValuePair(Of Integer, String)(3, $"Alt 3 – {If(CurrentSummary.ContainsKey(3), CurrentSummary(3), "(empty)")}"),
+                    New KeyValuePair(Of Integer, String)(4, $"Alt 4 – {If(CurrentSummary.ContainsKey(4), CurrentSummary(4), "(empty)")}")
                 })
             }
         })
