@@ -363,7 +363,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub PnlDiagramScroll_Resize(sender As Object, e As EventArgs)
+    Private Sub PnlDiagramScroll_Resize(sender As Object, e As EventArgs) Handles pnlBFDiagram.Resize
         Dim NewPnLTopPositiion = pnlDiagramHeader.Bottom + 5
 
 
@@ -386,17 +386,17 @@ Partial Public Class Form1
         pnlDiagramCanvas.Height = Math.Max(requiredH, availableH)
     End Sub
 
-    Private Sub PropertyGrid_PropertyValueChanged(ByVal sender As Object, ByVal e As PropertyValueChangedEventArgs)
+    Private Sub PropertyGrid_PropertyValueChanged(ByVal sender As Object, ByVal e As PropertyValueChangedEventArgs) Handles propGrid.PropertyValueChanged
         ' Refresh the selected block’s graphics
         If selectedBlock IsNot Nothing Then
             Dim unit As UnitProps = CType(selectedBlock.Tag, UnitProps)
             ' The match is on the display label, so renaming that label stops the image from
-            ' reloading. A missing file falls back to the icon for the unit name.
+            ' reloading. A missing file falls back to the icon for the unit operation.
             If e.ChangedItem.Label = "Path to Block Image" Then
                 If System.IO.File.Exists(unit.ImagePath) Then
                     selectedBlock.Image = Image.FromFile(unit.ImagePath)
                 Else
-                    selectedBlock.Image = LoadIcon(unit.Name)
+                    selectedBlock.Image = LoadIcon(unit.Operation)
                 End If
             End If
             pnlDiagramCanvas.Invalidate()
@@ -411,7 +411,7 @@ Partial Public Class Form1
         pnlDiagramCanvas.Invalidate()
     End Sub
 
-    Private Sub PropertyGrid_SelectedGridItemChanged(sender As Object, e As SelectedGridItemChangedEventArgs)
+    Private Sub PropertyGrid_SelectedGridItemChanged(sender As Object, e As SelectedGridItemChangedEventArgs) Handles propGrid.SelectedGridItemChanged
         ' Category rows have no property of their own, so the description is left unchanged for
         ' them.
         If e.NewSelection IsNot Nothing AndAlso Not e.NewSelection.GridItemType = GridItemType.Category Then

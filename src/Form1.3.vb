@@ -58,7 +58,7 @@ Partial Public Class Form1
         EnsureCanvasMinSize()
     End Sub
 
-    Private Sub NewMenuItem_Click(sender As Object, e As EventArgs) Handles NewToolStripMenuItem.Click
+    Private Sub NewMenuItem_Click(sender As Object, e As EventArgs) Handles NewToolStripMenuItem.Click, ToolStripNew.Click
         If MessageBox.Show("Are you sure you want to clear the diagram and start a new project?", "Confirm New", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
             Exit Sub
         End If
@@ -269,7 +269,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub ToolStripSaveScenario_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripSaveScenario_Click(sender As Object, e As EventArgs) Handles ToolStripSaveScenario.Click
         ' Check for operating profit before saving scenario
         If OperatingProfit <= 0 Then
             MessageBox.Show("Scenario cannot be saved because the operating profit is zero or negative." & vbCrLf &
@@ -444,7 +444,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub btnAnalyzeBlocks_click() Handles UnitOperationsAnalysisToolStripMenuItem.Click
+    Private Sub btnAnalyzeBlocks_click() Handles UnitOperationsAnalysisToolStripMenuItem.Click, ToolStripUnits.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub
@@ -455,7 +455,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub btnAnalyzeThroughput_Click() Handles ThroughputSensitivityToolStripMenuItem.Click
+    Private Sub btnAnalyzeThroughput_Click() Handles ThroughputSensitivityToolStripMenuItem.Click, ToolStripThroughput.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub
@@ -472,7 +472,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub btnSensitivity_Click() Handles IngredientsCostAnalysisToolStripMenuItem.Click
+    Private Sub btnSensitivity_Click() Handles IngredientsCostAnalysisToolStripMenuItem.Click, ToolStripAnalyzeIngredients.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub
@@ -483,7 +483,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub btnfrmPackSens_Click() Handles PackMaterialsCostAnalysisToolStripMenuItem.Click
+    Private Sub btnfrmPackSens_Click() Handles PackMaterialsCostAnalysisToolStripMenuItem.Click, ToolStripAnlzPack.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub
@@ -494,7 +494,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub btnPriceSens_Click() Handles SalePricesCostAnalysisToolStripMenuItem.Click
+    Private Sub btnPriceSens_Click() Handles SalePricesCostAnalysisToolStripMenuItem.Click, ToolStripPrice.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub
@@ -505,7 +505,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub btnAnalyzeEquipment_Click() Handles EquipmentComparisonToolStripMenuItem.Click
+    Private Sub btnAnalyzeEquipment_Click() Handles EquipmentComparisonToolStripMenuItem.Click, ToolStripEquipment.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub
@@ -540,7 +540,7 @@ Partial Public Class Form1
         End Using
     End Sub
 
-    Private Sub btnInflation_Click()
+    Private Sub btnInflation_Click() Handles ToolStripInflation.Click, InflationAnalysisToolStripMenuItem.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub
@@ -552,7 +552,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripSimulation_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripSimulation_Click(sender As Object, e As EventArgs) Handles ToolStripIE.Click, SimulationToolStripMenuItem.Click
 
         ' If the dgvFinance has no data, exit
         If Not HasData() Then Exit Sub

@@ -22,7 +22,7 @@ Partial Public Class Form1
         ' Yearly hours: days × shifts × 8 hours × yield. For example, 250 × 2 × 8 × 90% = 3600.
         AvailableProductionHours = ((processProps.WorkingDays * processProps.NumberOfShifts * 8) * processProps.PercentYield / 100)
     End Sub
-    Private Sub btnBFDDesigner_Click(sender As Object, e As EventArgs)
+    Private Sub btnBFDDesigner_Click(sender As Object, e As EventArgs) Handles ToolStripBFDDesigner.Click
         Using frm As New frmBFDDesigner()
             ' processProps is replaced only on OK. The panel and each block are invalidated so
             ' they repaint with the new design.
@@ -61,6 +61,7 @@ Partial Public Class Form1
             PnLDetailsStatus = False
         Else : PnLDetailsStatus = True
         End If
+        UpdateFinanceGrid(processProps.AnnualVolume)
     End Sub
     Private Sub UpdateToolbarState()
         Dim hasSelection As Boolean = selectedBlock IsNot Nothing
@@ -164,6 +165,7 @@ Partial Public Class Form1
             AddExpense("Revenue", $"{P.ProductName} ({P.Percent}%)", ProdRevenue, "", blocks.Count)
         Next
         'Whole Process
+        ReDim TotalMaterialToNext(0 To blocks.Count - 1)
         ReDim TotalProduct1Volume(0 To blocks.Count - 1)
         ReDim TotalProduct2Volume(0 To blocks.Count - 1)
         ReDim TotalProduct3Volume(0 To blocks.Count - 1)

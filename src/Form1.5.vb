@@ -290,7 +290,7 @@ Partial Public Class Form1
         Return warnings
     End Function
 
-    Private Sub ToolStripINV_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripINV_Click(sender As Object, e As EventArgs) Handles ToolStripINV.Click
         If Not HasData() Then
             Exit Sub
         End If

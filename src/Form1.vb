@@ -14,7 +14,7 @@ Imports System.Reflection
 Partial Public Class Form1
     Inherits Form
 
-    Public blocks As List(Of PictureBox)
+    Public blocks As New List(Of PictureBox)
     Private Const BlockWidth As Integer = 120
     Private Const BlockHeight As Integer = 60
     Private Const VerticalSpacing As Integer = 180
@@ -47,6 +47,49 @@ Partial Public Class Form1
     Friend WithEvents pnlUnitOperations As Panel
     Friend WithEvents pnlDiagramCanvas As Panel
     Friend WithEvents showVolume As NumericUpDown
+
+    'Start: licence check, then the project data, palette and diagram
+    ' ******************************************************************
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        LicenseManagerSimple.EnforceLicenseBehavior()
+        If ForceExitDueToLicense Then Return
+        InitializeApplication()
+    End Sub
+
+    Friend Sub InitializeApplication()
+        iconCache = New Dictionary(Of String, Image)
+        processProps = New ProcessProps
+        productProps = New ProductProps
+        ingredientProps = New IngredientProps
+        packagingProps = New PackagingProps
+        equipmentAltProps = New EquipmentAltProps
+        UnitOpLibrary = System.Text.Json.JsonSerializer.Deserialize(Of Dictionary(Of String, UnitOperation))(
+            File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UnitOperations.json")))
+        Me.Text = $"TEA Navigator v{Application.ProductVersion} - Block Diagram | Finance | TEA Modeling - License for: {LicenseUserName}  {currentFilePath}"
+
+        BuildUnitOperations()
+        BuildBFDHeaderLayout()
+        showProcessName.Text = processProps.ProcessName
+        showProductName.Text = processProps.ProdName
+        EnsureFixedBlocks()
+        CalculateMassBalanceAndPnL(processProps.AnnualVolume)
+        UpdateFinanceGrid(processProps.AnnualVolume)
+
+        ToolStripSaveScenario.Visible = LicenseState.HasInvestors
+        ToolStripINV.Visible = LicenseState.HasInvestors
+        ToolStripIE.Visible = LicenseState.HasIE
+        SimulationToolStripMenuItem.Visible = LicenseState.HasIE
+
+        ' The volume box is joined once the project exists, so its first value set by the
+        ' designer neither recalculates nor checks the bottleneck.
+        AddHandler showVolume.ValueChanged, AddressOf ShowVolume_Change
+        AddHandler showVolume.ValueChanged, AddressOf CheckAddingAnotherMachine
+    End Sub
+
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        If ForceExitDueToLicense Then Return
+        e.Cancel = Not ConfirmExit()
+    End Sub
 
     'Build the panel tool tab
     ' ******************************************************************
@@ -282,7 +325,7 @@ Partial Public Class Form1
 
     'Draw the chart
     ' ******************************************************************
-    Private Sub PnlDiagramCanvas_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub PnlDiagramCanvas_Paint(sender As Object, e As PaintEventArgs) Handles pnlDiagramCanvas.Paint
 
         ' Every per-block array below is indexed by the block position i. Painting waits until
         ' Utilization has exactly one entry per block, so a paint between adding a block and

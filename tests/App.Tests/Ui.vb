@@ -34,14 +34,14 @@ Public Module Ui
                          Finally
                              Application.DoEvents()
                              For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                                 f.Close()
+                                 f.Dispose()
                              Next
                              done.Set()
                          End Try
                      End Sub)
-            If Not done.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("UI action did not finish")
+            If Not done.Wait(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("UI action did not finish")
         End Using
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
     ''' <summary>
@@ -68,5 +68,45 @@ Public Module Ui
                             f.DialogResult = result
                         End Sub)
         Return texts
+    End Function
+End Module
+
+''' <summary>Starts the main window's project behind the licence check, as a fresh default instance.</summary>
+Public Module Main
+    Public Function StartMain(Optional features As String = "ST,AI,INV,IE") As Form1
+        LicenseState.InitializeFromRecord(New LicenseManagerSimple.LicenseRecord With {.Features = features})
+        My.MyProject.Forms.Form1 = Nothing
+        Dim f = My.MyProject.Forms.Form1
+        f.InitializeApplication()
+        Return f
+    End Function
+
+    ''' <summary>Calls a method of the program that is not public (a handler, a protected On... raiser).</summary>
+    Public Function Invoke(target As Object, name As String, ParamArray args() As Object) As Object
+        Dim m = target.GetType().GetMethods(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).
+            First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
+        Return m.Invoke(target, args)
+    End Function
+
+    ''' <summary>Reads a field of the program that is not public.</summary>
+    Public Function Field(target As Object, name As String) As Object
+        Dim t = target.GetType()
+        Do
+            Dim fi = t.GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+            If fi IsNot Nothing Then Return fi.GetValue(target)
+            t = t.BaseType
+        Loop
+    End Function
+
+    ''' <summary>Double-clicks a palette tile, as a user adds a unit operation.</summary>
+    Public Sub AddOperation(f As Form1, operation As String)
+        Dim tile = f.pnlUnitOperations.Controls.OfType(Of TabControl)().Single().
+            TabPages.Cast(Of TabPage)().SelectMany(Function(p) p.Controls(0).Controls.Cast(Of Control)()).
+            SelectMany(Function(c) c.Controls.OfType(Of PictureBox)()).First(Function(p) CStr(p.Tag) = operation)
+        Invoke(tile, "OnDoubleClick", EventArgs.Empty)
+    End Sub
+
+    Public Function PnLValue(f As Form1, label As String) As Double
+        Return CDbl(f.dgvFinance.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value).StartsWith(label)).Cells(1).Value)
     End Function
 End Module
