@@ -149,15 +149,29 @@ Public Class frmInvestorHub
     End Sub
 
     Private Sub dgvScenarios_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvScenarios.CellValueChanged
-        If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso _currentScenario IsNot Nothing AndAlso
        dgvScenarios.Columns(e.ColumnIndex).Name = "Include" Then
-
-            Dim isIncluded As Boolean = CBool(dgvScenarios.Rows(e.RowIndex).Cells("Include").Value)
 
             Dim hasIncluded As Boolean = dgvScenarios.Rows.
                                      Cast(Of DataGridViewRow)().
                                      Any(Function(r) CBool(If(r.Cells("Include").Value, False)))
 
+            ' Each ticked scenario's cash series is built through the cash grid in turn, then the
+            ' current scenario is loaded back and the chart shows the ticked series instead.
+            Dim current As TEAScenario = _currentScenario
+            Dim ticked As New List(Of Series)
+            For Each r As DataGridViewRow In dgvScenarios.Rows
+                If CBool(If(r.Cells("Include").Value, False)) Then
+                    LoadCashflowFromScenario(GlobalVariables.Scenarios(r.Index), 5)
+                    ticked.Add(chCashComp.Series(0))
+                End If
+            Next
+            LoadCashflowFromScenario(current, 5)
+            If hasIncluded Then chCashComp.Series.Clear()
+            For Each t In ticked
+                t.Color = Color.Empty
+                chCashComp.Series.Add(t)
+            Next
         End If
     End Sub
 
@@ -173,14 +187,15 @@ Public Class frmInvestorHub
         UpdateBaseGridsFromScenario(s)
         RunSensitivityAnalysis(s)
         LoadCashflowFromScenario(s, 5) ' Always load 5 years
+        dgvScenarios_CellValueChanged(dgvScenarios, New DataGridViewCellEventArgs(dgvScenarios.Columns("Include").Index, 0))
     End Sub
 
     Private Sub UpdateBaseGridsFromScenario(s As TEAScenario)
         dgvPnL.Rows.Clear()
         dgvPnL.Rows.Add("Annual Revenue", s.Revenue.ToString("N0"))
-        dgvPnL.Rows.Add("Equipment Investment", ((GlobalVariables.Depreciation * 10) - GlobalVariables.OtherInvestment).ToString("N0"))
-        dgvPnL.Rows.Add("Other Capital Investments", (GlobalVariables.OtherInvestment).ToString("N0"))
-        dgvPnL.Rows.Add("Total Capital Investment", (GlobalVariables.Depreciation * 10).ToString("N0"))
+        dgvPnL.Rows.Add("Equipment Investment", s.EquipmentInvestment.ToString("N0"))
+        dgvPnL.Rows.Add("Other Capital Investments", s.OtherInvestment.ToString("N0"))
+        dgvPnL.Rows.Add("Total Capital Investment", (s.EquipmentInvestment + s.OtherInvestment).ToString("N0"))
         dgvPnL.Rows.Add("Annual COGS Expenses", s.COGS.ToString("N0"))
         dgvPnL.Rows.Add("Annual Operating Expenses", s.OPEX.ToString("N0"))
         dgvPnL.Rows.Add("Depreciation", s.Depreciation.ToString("N0"))
@@ -541,7 +556,8 @@ Public Class frmInvestorHub
         txtExpFullYear.TextChanged,
         txtRevFullYear.TextChanged,
         txtExpStartPct.TextChanged,
-        txtRevStartPct.TextChanged
+        txtRevStartPct.TextChanged,
+        txtDiscountRate.TextChanged
 
         If _currentScenario Is Nothing Then Exit Sub
         If dgvCashflow.Columns.Count = 0 Then Exit Sub
