@@ -385,6 +385,7 @@ Public Class frmInvestorHub
             .EditMode = DataGridViewEditMode.EditOnEnter
 
             ' 2.  (Re)create columns for years 0 .. numYears
+            .CancelEdit() ' Mono's Clear fails while a cell is in edit (EditOnEnter keeps one there)
             .Columns.Clear()
             .Rows.Clear()
 
@@ -946,6 +947,7 @@ Public Class frmInvestorHub
         chCashComp.Series.Clear()
         chCashComp.Dispose()               ' release its resources
         dgvCashflow.DataSource = Nothing
+        dgvCashflow.CancelEdit()           ' Mono's Clear fails while a cell is in edit
         dgvCashflow.Rows.Clear()           ' safest direct clear
         Me.Dispose()                       ' release form & children
     End Sub
