@@ -54,20 +54,22 @@ Module OfficeConnection
         End If
 
         ' Create the PowerPoint application (late binding so no reference is required)
-        Dim powerpnt = Type.GetTypeFromProgID("PowerPoint.Application")
-        ' GetTypeFromProgID returns Nothing when the ProgID is not registered. The temp files
+        Dim ppt As Object = Nothing
+        Try
+            ppt = CreateObject("PowerPoint.Application")
+        Catch
+        End Try
+        ' CreateObject throws when no class is registered under the ProgID. The temp files
         ' captured above are removed here because the main Finally is not reached from this point.
-        If powerpnt Is Nothing Then
+        If ppt Is Nothing Then
             MessageBox.Show("Microsoft PowerPoint is not installed on this machine.", "Export", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             CleanupTempFiles(images)
             Return
         End If
 
-        Dim ppt As Object = Nothing
         Dim presentation As Object = Nothing
 
         Try
-            ppt = Activator.CreateInstance(powerpnt)
             ppt.Visible = True
 
             ' Create a new presentation
