@@ -575,7 +575,7 @@ Partial Public Class Form1
             System.IO.File.WriteAllBytes(tempPath, My.Resources.TEAExplained)
 
             ' Open the PDF using the default system application
-            Process.Start(New ProcessStartInfo(tempPath) With {.UseShellExecute = True})
+            OfficeConnection.OpenDocument(tempPath)
         Catch ex As Exception
             MessageBox.Show("Error opening help file: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -588,7 +588,7 @@ Partial Public Class Form1
             System.IO.File.WriteAllBytes(tempPath, My.Resources.PnLExpalined)
 
             ' Open the PDF using the default system application
-            Process.Start(New ProcessStartInfo(tempPath) With {.UseShellExecute = True})
+            OfficeConnection.OpenDocument(tempPath)
         Catch ex As Exception
             MessageBox.Show("Error opening help file: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -601,7 +601,7 @@ Partial Public Class Form1
             System.IO.File.WriteAllBytes(tempPath, My.Resources.BFDExplained)
 
             ' Open the PDF using the default system application
-            Process.Start(New ProcessStartInfo(tempPath) With {.UseShellExecute = True})
+            OfficeConnection.OpenDocument(tempPath)
         Catch ex As Exception
             MessageBox.Show("Error opening help file: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -615,7 +615,7 @@ Partial Public Class Form1
             System.IO.File.WriteAllBytes(tempPath, My.Resources.CaseStudy)
 
             ' Open the PDF using the default system application
-            Process.Start(New ProcessStartInfo(tempPath) With {.UseShellExecute = True})
+            OfficeConnection.OpenDocument(tempPath)
         Catch ex As Exception
             MessageBox.Show("Error opening help file: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

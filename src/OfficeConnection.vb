@@ -185,7 +185,7 @@ Module OfficeConnection
                 End Using
 
                 ' Open Excel
-                Process.Start(New ProcessStartInfo(sfd.FileName) With {.UseShellExecute = True})
+                OpenDocument(sfd.FileName)
             Catch ex As Exception
                 MessageBox.Show("Export failed: " & ex.Message, "Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -465,12 +465,24 @@ Module OfficeConnection
 
                 End Using
 
-                Process.Start(New ProcessStartInfo(sfd.FileName) With {.UseShellExecute = True})
+                OpenDocument(sfd.FileName)
 
             Catch ex As Exception
                 MessageBox.Show("Error exporting chart: " & ex.Message, "Export Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens a saved document with its default program. Mono's shell execute refuses documents
+    ''' ("Access denied") even where xdg-open exists, so off Windows xdg-open is started directly.
+    ''' </summary>
+    Friend Sub OpenDocument(path As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & path & """")
+        Else
+            Process.Start(New ProcessStartInfo(path) With {.UseShellExecute = True})
+        End If
     End Sub
 
     ''' <summary>
