@@ -357,8 +357,8 @@ Module OfficeConnection
         End If
 
         'Strip currency symbols & separators
-        'Accepting commas, spaces, and leading $, €, £
-        s = s.Replace("$", "").Replace("€", "").Replace("£", "")
+        'Accepting commas, spaces, and leading $, €, £ or the current culture's symbol (¤ in the invariant one)
+        s = s.Replace("$", "").Replace("€", "").Replace("£", "").Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol, "")
         'Allow thousands separators
         s = s.Replace(",", "").Replace(" ", "")
 

@@ -1,0 +1,99 @@
+Imports System.IO.Compression
+Imports ClosedXML.Excel
+
+''' <summary>Exports and help documents, through the main window's menus as a user runs them.</summary>
+Public Class ExportTests
+
+    ''' <summary>
+    ''' Answers the next save dialog (Mono hosts it in a form of its own) with the given path, then
+    ''' runs andThen, which can answer what the export shows next.
+    ''' </summary>
+    Private Shared Sub SaveAs(target As String, Optional andThen As Action = Nothing)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "DialogForm")
+                                   If d Is Nothing Then Return
+                                   timer.Stop()
+                                   timer.Dispose()
+                                   d.Controls.OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith(Path.GetExtension(target))).Text = target
+                                   CType(d.AcceptButton, Button).PerformClick()
+                                   andThen?.Invoke()
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Private Shared Function TempFile(extension As String) As String
+        Return Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & extension)
+    End Function
+
+    <Fact>
+    Public Sub PowerPointExportWritesPnLAndDiagramSlides()
+        Dim target = TempFile(".pptx")
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   AddOperation(f, "Mixing")
+                   SaveAs(target, Sub() Ui.AnswerMessageBox())
+                   f.CopyBlockFlowDiagramToolStripMenuItem.PerformClick()
+               End Sub)
+        Using zip As New ZipArchive(File.OpenRead(target))
+            Assert.Equal({"slide1.png", "slide2.png"}, zip.Entries.Select(Function(e) e.FullName).ToArray())
+            Assert.All(zip.Entries, Sub(e) Assert.True(e.Length > 0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExcelExportWritesThePnLRows()
+        Dim target = TempFile(".xlsx")
+        Dim labels As String() = Nothing
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   AddOperation(f, "Mixing")
+                   labels = f.dgvFinance.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value).Trim()).ToArray()
+                   SaveAs(target)
+                   f.ExportPLToExcelToolStripMenuItem.PerformClick()
+               End Sub)
+        Using wb As New XLWorkbook(target)
+            Dim ws = wb.Worksheet("PnL")
+            Assert.Equal(labels.Length + 1, ws.LastRowUsed().RowNumber())
+            Assert.Equal(labels, Enumerable.Range(2, labels.Length).Select(Function(r) ws.Cell(r, 1).GetString()).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnitOperationsExcelExportWritesChartSeriesAsColumns()
+        Dim gridFile = TempFile(".xlsx"), chartFile = TempFile(".xlsx")
+        Dim names As String() = Nothing, values As Double() = Nothing
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   AddOperation(f, "Mixing")
+                   ' A product price (as the products dialog stores it) and an equipment cost on the block
+                   ' (as the property grid sets it), so there is data to analyse.
+                   f.productProps.ProductLines = New List(Of ProductLine) From {New ProductLine With {.ProductName = "Cream", .Percent = 100, .Value = 2}}
+                   f.blocks.Select(Function(b) DirectCast(b.Tag, UnitProps)).First(Function(u) u.Operation = "Mixing").EquipmentCost = 50000
+                   Invoke(f, "ShowVolume_Change")
+                   Ui.Answer(Of frmAnalyzeBlocks)(Sub(w)
+                                                      names = w.BlocksChart.Series.Cast(Of DataVisualization.Charting.Series)().Select(Function(s) s.Name).ToArray()
+                                                      values = w.BlocksChart.Series(0).Points.Select(Function(p) p.YValues(0)).ToArray()
+                                                      SaveAs(gridFile, Sub() SaveAs(chartFile))
+                                                      w.ToolStripExcelExport.PerformClick()
+                                                      w.Close()
+                                                  End Sub)
+                   f.UnitOperationsAnalysisToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.True(File.Exists(gridFile))
+        Assert.NotEmpty(values)
+        Using wb As New XLWorkbook(chartFile)
+            Dim ws = wb.Worksheet(1)
+            Assert.Equal(names, Enumerable.Range(2, names.Length).Select(Function(c) ws.Cell(1, c).GetString()).ToArray())
+            Assert.Equal(values, Enumerable.Range(2, values.Length).Select(Function(r) ws.Cell(r, 2).GetDouble()).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HelpItemWritesItsPdf()
+        Dim pdf = Path.Combine(Path.GetTempPath(), "TEAEplained.pdf")
+        File.Delete(pdf)
+        Ui.Run(Sub() My.MyProject.Forms.Form1.WhatIsTEAToolStripMenuItem.PerformClick())
+        Assert.Equal("%PDF", File.ReadAllText(pdf).Substring(0, 4))
+    End Sub
+End Class
