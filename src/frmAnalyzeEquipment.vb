@@ -57,7 +57,6 @@ Public Class frmAnalyzeEquipment
         ' With auto-generation off, only the designer columns exist. UpdateAlternativeData reads
         ' cells by those column names ("clmBlock", "clmMake", …).
         dgvEquipmentAlternatives.AutoGenerateColumns = False ' we manage columns manually
-        dgvEquipmentAlternatives.DataSource = bs
 
         ' Map DataGridView columns (names) to the model’s properties
         clmBlock.DataPropertyName = "Block"
@@ -73,9 +72,11 @@ Public Class frmAnalyzeEquipment
         clmEnergy.DataPropertyName = "Energy"
         clmFootprint.DataPropertyName = "Footprint"
         clmCapacity.DataPropertyName = "Capacity"
+        dgvEquipmentAlternatives.DataSource = bs
 
         ' Prefs
-        dgvEquipmentAlternatives.AllowUserToAddRows = True
+        ' No new-row placeholder: under Mono, the first line saved beneath it throws.
+        dgvEquipmentAlternatives.AllowUserToAddRows = False
         dgvEquipmentAlternatives.AllowUserToDeleteRows = True
         dgvEquipmentAlternatives.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
 
@@ -429,13 +430,13 @@ Public Class frmAnalyzeEquipment
         ' Controls are found by name inside GroupBox1, so these textboxes must keep their designer
         ' names and stay direct children of GroupBox1.
         Dim capacity As Double = Val(GroupBox1.Controls("txtCapacity" & EqNum).Text)
-        ' Val stops at the first character it can't read, so the thousands separators from the N0
-        ' formatting are stripped before parsing; otherwise "1,200" would read as 1.
+        ' Val stops at the first character it can't read, so the thousands separators from the N0 and
+        ' N1 formatting are stripped before parsing; otherwise "1,200" would read as 1.
         Dim cost As Double = Val(GroupBox1.Controls("txtCost" & EqNum).Text.Replace(",", ""))
         Dim maintenance As Double = Val(GroupBox1.Controls("txtMaint" & EqNum).Text.Replace(",", ""))
-        Dim labor As Double = Val(GroupBox1.Controls("txtLabor" & EqNum).Text)
-        Dim energy As Double = Val(GroupBox1.Controls("txtEnergy" & EqNum).Text)
-        Dim footprint As Double = Val(GroupBox1.Controls("txtFootprint" & EqNum).Text)
+        Dim labor As Double = Val(GroupBox1.Controls("txtLabor" & EqNum).Text.Replace(",", ""))
+        Dim energy As Double = Val(GroupBox1.Controls("txtEnergy" & EqNum).Text.Replace(",", ""))
+        Dim footprint As Double = Val(GroupBox1.Controls("txtFootprint" & EqNum).Text.Replace(",", ""))
         Dim availableHours As Double = Val(lblHours.Text)
         Dim rowVolume As Double
         Dim units As Double

@@ -26,12 +26,12 @@ Public Class frmIngredients
     ' This must be off before DataSource is set, so that only the designer columns are bound and
     ' no extra columns are generated.
     IngredientsGrid.AutoGenerateColumns = False
-    IngredientsGrid.DataSource = bs
     clmIngredientName.DataPropertyName = NameOf(IngredientLine.IngredientName)
     clmIngredientNumber.DataPropertyName = NameOf(IngredientLine.IngredientNumber)
     clmIngredientPercent.DataPropertyName = NameOf(IngredientLine.IngredientPercent)
     clmCost.DataPropertyName = NameOf(IngredientLine.IngredientCost)
     clmIngredientComment.DataPropertyName = NameOf(IngredientLine.IngredientComment)
+    IngredientsGrid.DataSource = bs
 
     IngredientsGrid.AllowUserToAddRows = True
     IngredientsGrid.AllowUserToDeleteRows = True
@@ -270,7 +270,8 @@ Public Class frmIngredients
               Me.IngredientLines.Clear()
             End If
 
-            Dim added As Integer = 0
+            ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
+            Dim added As Integer = 0 : IngredientsGrid.AllowUserToAddRows = False
             For r As Integer = firstDataRow To lastRow
               Dim name = ws.Cell(r, colName).GetString().Trim()
               ' Rows with a blank name are skipped and not counted in added.
@@ -307,7 +308,7 @@ Public Class frmIngredients
               added += 1
             Next
 
-            bs.ResetBindings(False)
+            IngredientsGrid.AllowUserToAddRows = True : bs.ResetBindings(False)
             Me.IngredientsGrid.Refresh()
 
             MessageBox.Show($"Imported {added} ingredient line(s) from '{chosenSheet}'.",

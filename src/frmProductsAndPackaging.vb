@@ -55,10 +55,8 @@ Public Class frmProductsAndPackaging
         ' Automatic columns are off so the designer columns are kept. Each DataPropertyName below
         ' must match a property name on the bound type exactly.
         ProductsGrid.AutoGenerateColumns = False
-        ProductsGrid.DataSource = bsProducts
 
         PackagingGrid.AutoGenerateColumns = False
-        PackagingGrid.DataSource = bsPackaging
 
         clmProductName.DataPropertyName = "ProductName"
         clmProductNumber.DataPropertyName = "ProductNumber"
@@ -71,6 +69,8 @@ Public Class frmProductsAndPackaging
         clmPackagingCost.DataPropertyName = "PackagingCost"
         clmPackagingUsage.DataPropertyName = "PackagingUsage"
         clmPackagingComment.DataPropertyName = "PackagingComment"
+        ProductsGrid.DataSource = bsProducts
+        PackagingGrid.DataSource = bsPackaging
 
         ProductsGrid.AllowUserToAddRows = True
         ProductsGrid.AllowUserToDeleteRows = True
@@ -360,7 +360,8 @@ Public Class frmProductsAndPackaging
                         ProductLines.Clear()
                     End If
 
-                    Dim added As Integer = 0
+                    ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
+                    Dim added As Integer = 0 : ProductsGrid.AllowUserToAddRows = False
                     For r As Integer = startRow To lastRow
                         Dim who As String = ws.Cell(r, c1).GetString().Trim()
                         ' Rows with a blank name are skipped and not counted in the import total.
@@ -412,7 +413,7 @@ Public Class frmProductsAndPackaging
                     Next
 
                     ' Refresh grid and report
-                    bsProducts.ResetBindings(False)
+                    ProductsGrid.AllowUserToAddRows = True : bsProducts.ResetBindings(False)
                     ProductsGrid.Refresh()
                     MessageBox.Show($"Imported {added} product line(s) from '{chosenSheetName}'.",
                                 "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -516,7 +517,8 @@ Public Class frmProductsAndPackaging
                         PackagingLines.Clear()
                     End If
 
-                    Dim added As Integer = 0
+                    ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
+                    Dim added As Integer = 0 : PackagingGrid.AllowUserToAddRows = False
                     For r As Integer = startRow To lastRow
                         Dim who As String = ws.Cell(r, c1).GetString().Trim()
                         If who = "" Then Continue For
@@ -557,7 +559,7 @@ Public Class frmProductsAndPackaging
                     Next
 
                     ' Refresh grid and report
-                    bsPackaging.ResetBindings(False)
+                    PackagingGrid.AllowUserToAddRows = True : bsPackaging.ResetBindings(False)
                     PackagingGrid.Refresh()
                     MessageBox.Show($"Imported {added} packaging line(s) from '{chosenSheetName}'.",
                                 "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
