@@ -1,0 +1,200 @@
+Imports ClosedXML.Excel
+
+''' <summary>Answers windows whose classes tests cannot name (private ones, and Mono's own dialogs).</summary>
+Public Module Dialogs
+    ''' <summary>Answers the newest visible window whose class is named typeName.</summary>
+    Public Sub AnswerNamed(typeName As String, handler As Action(Of Form))
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = typeName)
+                                   If f Is Nothing Then Return
+                                   timer.Stop()
+                                   timer.Dispose()
+                                   handler(f)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Public Sub AnswerOk()
+        AnswerNamed("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.OK)
+    End Sub
+
+    ''' <summary>Picks a file in Mono's open file dialog.</summary>
+    Public Sub AnswerFile(path As String)
+        AnswerNamed("DialogForm", Sub(d)
+                                      d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                                      d.AcceptButton.PerformClick()
+                                  End Sub)
+    End Sub
+
+    ''' <summary>Writes a one-sheet workbook: a header row, then data rows.</summary>
+    Public Function Workbook(ParamArray rows()() As Object) As String
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Using wb As New XLWorkbook()
+            Dim ws = wb.AddWorksheet("Sheet1")
+            For r = 0 To rows.Length - 1
+                For c = 0 To rows(r).Length - 1
+                    ws.Cell(r + 1, c + 1).Value = XLCellValue.FromObject(rows(r)(c))
+                Next
+            Next
+            wb.SaveAs(path)
+        End Using
+        Return path
+    End Function
+
+    ''' <summary>Imports a workbook through an import button and its column-mapping dialog.</summary>
+    Public Sub Import(button As Button, dialogName As String, path As String)
+        AnswerFile(path)
+        AnswerNamed(dialogName, Sub(d) d.AcceptButton.PerformClick())
+        AnswerOk()
+        button.PerformClick()
+    End Sub
+End Module
+
+Public Class GridTests
+
+    <Fact>
+    Public Sub IngredientsDialogShowsTheLinesAndOkReachesTheProjectAndPnL()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   f.ingredientProps.IngredientLine = New List(Of IngredientLine) From {New IngredientLine With {.IngredientName = "Flour", .IngredientPercent = 100, .IngredientCost = 100}}
+                   Dim cogsBefore = GlobalVariables.COGS
+                   Dim shown As Object = Nothing
+                   AnswerNamed("frmIngredients", Sub(d)
+                                                     Dim g = DirectCast(d, frmIngredients).IngredientsGrid
+                                                     shown = g.Rows(0).Cells("clmIngredientName").Value
+                                                     g.Rows(0).Cells("clmCost").Value = 300.0
+                                                     AnswerOk()
+                                                     DirectCast(d, frmIngredients).btnOK.PerformClick()
+                                                 End Sub)
+                   Invoke(f, "Block_Click", f.blocks(0), EventArgs.Empty)
+                   Assert.Equal("Flour", shown)
+                   Assert.Equal(300, f.ingredientProps.IngredientLine.Single().IngredientCost)
+                   Assert.True(GlobalVariables.COGS > cogsBefore)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IngredientsImportFromExcelAddsLines()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   Dim path = Workbook({"Name", "Percent", "Cost"}, {"Sugar", 1, 2.5})
+                   AnswerNamed("frmIngredients", Sub(d)
+                                                     Dim dlg = DirectCast(d, frmIngredients)
+                                                     Import(dlg.btnImportExcel, "ExcelImportDialog", path)
+                                                     AnswerOk()
+                                                     dlg.btnOK.PerformClick()
+                                                 End Sub)
+                   Invoke(f, "Block_Click", f.blocks(0), EventArgs.Empty)
+                   Dim line = f.ingredientProps.IngredientLine.Single()
+                   Assert.Equal("Sugar", line.IngredientName)
+                   Assert.Equal(100, line.IngredientPercent)
+                   Assert.Equal(2.5, line.IngredientCost)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProductsDialogShowsBothGridsAndOkReachesTheProjectAndPnL()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   f.productProps.ProductLines = New List(Of ProductLine) From {New ProductLine With {.ProductName = "Bread", .Percent = 100, .Value = 10}}
+                   f.packagingProps.PackagingLines = New List(Of PackagingLine) From {New PackagingLine With {.PackagingName = "Bag", .PackagingUsage = 1, .PackagingCost = 1}}
+                   Dim revenue = GlobalVariables.Revenue, cogsBefore = GlobalVariables.COGS
+                   Dim shown As New List(Of Object)
+                   AnswerNamed("frmProductsAndPackaging", Sub(d)
+                                                              Dim dlg = DirectCast(d, frmProductsAndPackaging)
+                                                              shown.Add(dlg.ProductsGrid.Rows(0).Cells("clmProductName").Value)
+                                                              shown.Add(dlg.PackagingGrid.Rows(0).Cells("clmPackagingName").Value)
+                                                              dlg.ProductsGrid.Rows(0).Cells("clmValue").Value = 20.0
+                                                              dlg.PackagingGrid.Rows(0).Cells("clmPackagingCost").Value = 5.0
+                                                              AnswerOk()
+                                                              dlg.btnOK.PerformClick()
+                                                          End Sub)
+                   Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
+                   Assert.Equal({"Bread", "Bag"}, shown)
+                   Assert.Equal(20, f.productProps.ProductLines.Single().Value)
+                   Assert.Equal(5, f.packagingProps.PackagingLines.Single().PackagingCost)
+                   Assert.True(GlobalVariables.Revenue > revenue)
+                   Assert.True(GlobalVariables.COGS > cogsBefore)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProductsAndPackagingImportFromExcelAddLines()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   Dim products = Workbook({"Product Name", "Percent", "Value"}, {"Bread", 1, 10})
+                   Dim packaging = Workbook({"Name", "Price"}, {"Box", 1.5})
+                   AnswerNamed("frmProductsAndPackaging", Sub(d)
+                                                              Dim dlg = DirectCast(d, frmProductsAndPackaging)
+                                                              Import(dlg.btnLoadProductsFromExcel, "ExcelImportDialog5", products)
+                                                              Import(dlg.btnLoadPackagingFromExcel, "ExcelImportDialog5", packaging)
+                                                              AnswerOk()
+                                                              dlg.btnOK.PerformClick()
+                                                          End Sub)
+                   Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
+                   Assert.Equal({"Bread"}, f.productProps.ProductLines.Select(Function(p) p.ProductName))
+                   Assert.Equal(10, f.productProps.ProductLines(0).Value)
+                   Assert.Equal({"Box"}, f.packagingProps.PackagingLines.Select(Function(p) p.PackagingName))
+                   Assert.Equal(1.5, f.packagingProps.PackagingLines(0).PackagingCost)
+               End Sub)
+    End Sub
+    ''' <summary>Adds a product and two unit operations, and opens the equipment comparison as the toolbar does.</summary>
+    Private Sub WithEquipmentComparison(f As Form1, handler As Action(Of frmAnalyzeEquipment))
+        f.productProps.ProductLines = New List(Of ProductLine) From {New ProductLine With {.ProductName = "Bread", .Percent = 100, .Value = 10}}
+        AddOperation(f, "Mixing")
+        AddOperation(f, "Pasteurizing")
+        AnswerNamed("frmAnalyzeEquipment", Sub(d) handler(DirectCast(d, frmAnalyzeEquipment)))
+        f.ToolStripEquipment.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub EquipmentAlternativesSurviveABlockChangeSwapAndSaveToTheProject()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   Dim seen As New List(Of String), alt1 As String() = Nothing
+                   Dim project = IO.Path.GetTempFileName()
+                   f.GetType().GetField("currentFilePath", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, project)
+                   WithEquipmentComparison(f, Sub(d)
+                                                  d.cboBlocks.SelectedIndex = 0
+                                                  alt1 = {d.txtType1.Text, d.txtCost1.Text}
+                                                  d.txtMake2.Text = "Acme" : d.txtType2.Text = "Drum" : d.txtCost2.Text = "5000"
+                                                  d.cboBlocks.SelectedIndex = 1
+                                                  seen.Add(d.txtMake2.Text)
+                                                  d.cboBlocks.SelectedIndex = 0
+                                                  seen.Add(d.txtMake2.Text)
+                                                  AnswerOk()
+                                                  d.SwapWithAlt2ToolStripMenuItem.PerformClick()
+                                                  seen.AddRange({d.txtMake1.Text, d.txtType1.Text, d.txtType2.Text})
+                                                  AnswerOk()
+                                                  d.ToolStripCloseSave.PerformClick()
+                                              End Sub)
+                   Assert.Equal({"", "Acme", "Acme", "Drum", alt1(0)}, seen)
+                   Dim alt = DirectCast(Field(f, "equipmentAltProps"), EquipmentAltProps).EquipmentAltLine.Single()
+                   Assert.Equal({"2", alt1(0), alt1(1)}, {alt.Block, alt.Type, alt.Cost})
+                   Dim unit = DirectCast(f.blocks(1).Tag, UnitProps)
+                   Assert.Equal(("Acme", 5000.0), (unit.EquipmentMake, unit.EquipmentCost))
+                   Assert.Contains("Acme", File.ReadAllText(project))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CalculateTakesTheFullPowerOfAlt1()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   Dim running As String = Nothing, volume As String = Nothing
+                   WithEquipmentComparison(f, Sub(d)
+                                                  Dim unit = DirectCast(f.blocks(1).Tag, UnitProps)
+                                                  unit.EquipmentEnergy = 1500 : unit.EquipmentThroughput = 1
+                                                  unit.LaborCrew = 0 : unit.EquipmentMaintenance = 0 : unit.EquipmentFootprint = 0
+                                                  d.cboBlocks.SelectedIndex = 0
+                                                  d.ToolStripCalc.PerformClick()
+                                                  volume = CStr(d.dgvSensitivity.Rows(4).Cells(0).Value)
+                                                  running = CStr(d.dgvSensitivity.Rows(4).Cells("Alt 1 Running Expenses ($)").Value)
+                                                  d.ToolStripCloseNoSave.PerformClick()
+                                              End Sub)
+                   Dim kWhCost = DirectCast(Field(f, "processProps"), ProcessProps).KWHrCost
+                   Assert.Equal((1500 * Val(volume) * kWhCost).ToString("#,#"), running)
+               End Sub)
+    End Sub
+End Class
