@@ -49,6 +49,24 @@ Public Module Dialogs
         AnswerOk()
         button.PerformClick()
     End Sub
+
+    ''' <summary>Adds a product and two unit operations, and opens the equipment comparison as the toolbar does.</summary>
+    Public Sub WithEquipmentComparison(f As Form1, handler As Action(Of frmAnalyzeEquipment))
+        f.productProps.ProductLines = New List(Of ProductLine) From {New ProductLine With {.ProductName = "Bread", .Percent = 100, .Value = 10}}
+        AddOperation(f, "Mixing")
+        AddOperation(f, "Pasteurizing")
+        AnswerNamed("frmAnalyzeEquipment", Sub(d) handler(DirectCast(d, frmAnalyzeEquipment)))
+        f.ToolStripEquipment.PerformClick()
+    End Sub
+
+    ''' <summary>Lets the windows run until done says so, for at most 30 seconds.</summary>
+    Public Sub PumpUntil(done As Func(Of Boolean))
+        Dim deadline = Now.AddSeconds(30)
+        Do Until done() OrElse Now > deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
 End Module
 
 Public Class GridTests
@@ -139,15 +157,6 @@ Public Class GridTests
                    Assert.Equal(1.5, f.packagingProps.PackagingLines(0).PackagingCost)
                End Sub)
     End Sub
-    ''' <summary>Adds a product and two unit operations, and opens the equipment comparison as the toolbar does.</summary>
-    Private Sub WithEquipmentComparison(f As Form1, handler As Action(Of frmAnalyzeEquipment))
-        f.productProps.ProductLines = New List(Of ProductLine) From {New ProductLine With {.ProductName = "Bread", .Percent = 100, .Value = 10}}
-        AddOperation(f, "Mixing")
-        AddOperation(f, "Pasteurizing")
-        AnswerNamed("frmAnalyzeEquipment", Sub(d) handler(DirectCast(d, frmAnalyzeEquipment)))
-        f.ToolStripEquipment.PerformClick()
-    End Sub
-
     <Fact>
     Public Sub EquipmentAlternativesSurviveABlockChangeSwapAndSaveToTheProject()
         Ui.Run(Sub()
