@@ -46,12 +46,14 @@ Public Module Ui
 
     ''' <summary>
     ''' Answers the next open window of type T (a modal dialog or message box) with the given
-    ''' action, from a timer that runs inside the dialog's own message loop.
+    ''' action, from a timer that runs inside the dialog's own message loop. typeName narrows it
+    ''' to Mono's own dialog forms (MessageBoxForm, DialogForm).
     ''' </summary>
-    Public Sub Answer(Of T As Form)(handler As Action(Of T))
+    Public Sub Answer(Of T As Form)(handler As Action(Of T), Optional typeName As String = Nothing)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
-                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(
+                                       Function(x) x.Visible AndAlso (typeName Is Nothing OrElse x.GetType().Name = typeName))
                                    If f Is Nothing Then Return
                                    timer.Stop()
                                    timer.Dispose()
@@ -60,15 +62,23 @@ Public Module Ui
         timer.Start()
     End Sub
 
-    ''' <summary>Closes the next message box, whatever it says, and records its text.</summary>
+    ''' <summary>Closes the next message box with the given answer, and records its text.</summary>
     Public Function AnswerMessageBox(Optional result As DialogResult = DialogResult.OK) As List(Of String)
         Dim texts As New List(Of String)
         Answer(Of Form)(Sub(f)
-                            texts.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)) & " " & f.Text)
+                            texts.Add(f.Text & ": " & CStr(Field(f, "msgbox_text")))
                             f.DialogResult = result
-                        End Sub)
+                        End Sub, "MessageBoxForm")
         Return texts
     End Function
+
+    ''' <summary>Answers the next open or save file dialog with the given path.</summary>
+    Public Sub AnswerFileDialog(path As String)
+        Answer(Of Form)(Sub(d)
+                            d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                            d.AcceptButton.PerformClick()
+                        End Sub, "DialogForm")
+    End Sub
 End Module
 
 ''' <summary>Starts the main window's project behind the licence check, as a fresh default instance.</summary>
@@ -78,6 +88,8 @@ Public Module Main
         My.MyProject.Forms.Form1 = Nothing
         Dim f = My.MyProject.Forms.Form1
         f.InitializeApplication()
+        ' The handle the shown window would have, for the BeginInvoke of a block selection.
+        Dim handle = f.propGrid.Handle
         Return f
     End Function
 
@@ -107,6 +119,7 @@ Public Module Main
     End Sub
 
     Public Function PnLValue(f As Form1, label As String) As Double
-        Return CDbl(f.dgvFinance.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value).StartsWith(label)).Cells(1).Value)
+        Dim text = CStr(f.dgvFinance.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value).StartsWith(label)).Cells(1).Value)
+        Return Double.Parse(text.Replace("$", ""), Globalization.NumberStyles.Number)
     End Function
 End Module
