@@ -493,6 +493,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             ' Value (Y) range, from zero
             Dim yMin = Math.Min(0, If(ys.Count > 0, ys.Min(), 0))
             Dim yMax = Math.Max(0, If(ys.Count > 0, ys.Max(), 1))
+            ' A tenth of the range more on each side that has data, so value labels fit.
+            If yMin < 0 Then yMin -= (yMax - yMin) * 0.1
+            If yMax > 0 Then yMax += (yMax - yMin) * 0.1
             If Finite(area.AxisY.Minimum) Then yMin = area.AxisY.Minimum
             If Finite(area.AxisY.Maximum) Then yMax = area.AxisY.Maximum
             If yMax <= yMin Then yMax = yMin + 1
