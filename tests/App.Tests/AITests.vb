@@ -59,7 +59,7 @@ Public Class AITests
                                         Dim filled As String() = Nothing
                                         WithEquipmentComparison(f, Sub(d)
                                                                        SelectFirstBlock(f, d)
-                                                                       AnswerNamed("frmAIAlternativesReview",
+                                                                       Answer(Of frmAIAlternativesReview)(
                                                                            Sub(r)
                                                                                Dim grid = r.Controls.OfType(Of DataGridView)().Single()
                                                                                For i = 0 To 2

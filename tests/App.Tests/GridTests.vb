@@ -1,32 +1,7 @@
 Imports ClosedXML.Excel
 
-''' <summary>Answers windows whose classes tests cannot name (private ones, and Mono's own dialogs).</summary>
+''' <summary>Workbooks, imports and the equipment comparison for the grid and AI tests.</summary>
 Public Module Dialogs
-    ''' <summary>Answers the newest visible window whose class is named typeName.</summary>
-    Public Sub AnswerNamed(typeName As String, handler As Action(Of Form))
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = typeName)
-                                   If f Is Nothing Then Return
-                                   timer.Stop()
-                                   timer.Dispose()
-                                   handler(f)
-                               End Sub
-        timer.Start()
-    End Sub
-
-    Public Sub AnswerOk()
-        AnswerNamed("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.OK)
-    End Sub
-
-    ''' <summary>Picks a file in Mono's open file dialog.</summary>
-    Public Sub AnswerFile(path As String)
-        AnswerNamed("DialogForm", Sub(d)
-                                      d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                                      d.AcceptButton.PerformClick()
-                                  End Sub)
-    End Sub
-
     ''' <summary>Writes a one-sheet workbook: a header row, then data rows.</summary>
     Public Function Workbook(ParamArray rows()() As Object) As String
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
@@ -44,9 +19,9 @@ Public Module Dialogs
 
     ''' <summary>Imports a workbook through an import button and its column-mapping dialog.</summary>
     Public Sub Import(button As Button, dialogName As String, path As String)
-        AnswerFile(path)
-        AnswerNamed(dialogName, Sub(d) d.AcceptButton.PerformClick())
-        AnswerOk()
+        AnswerFileDialog(path)
+        Answer(Of Form)(Sub(d) d.AcceptButton.PerformClick(), dialogName)
+        AnswerMessageBox()
         button.PerformClick()
     End Sub
 
@@ -55,7 +30,7 @@ Public Module Dialogs
         f.productProps.ProductLines = New List(Of ProductLine) From {New ProductLine With {.ProductName = "Bread", .Percent = 100, .Value = 10}}
         AddOperation(f, "Mixing")
         AddOperation(f, "Pasteurizing")
-        AnswerNamed("frmAnalyzeEquipment", Sub(d) handler(DirectCast(d, frmAnalyzeEquipment)))
+        Answer(Of frmAnalyzeEquipment)(handler)
         f.ToolStripEquipment.PerformClick()
     End Sub
 
@@ -78,13 +53,13 @@ Public Class GridTests
                    f.ingredientProps.IngredientLine = New List(Of IngredientLine) From {New IngredientLine With {.IngredientName = "Flour", .IngredientPercent = 100, .IngredientCost = 100}}
                    Dim cogsBefore = GlobalVariables.COGS
                    Dim shown As Object = Nothing
-                   AnswerNamed("frmIngredients", Sub(d)
-                                                     Dim g = DirectCast(d, frmIngredients).IngredientsGrid
-                                                     shown = g.Rows(0).Cells("clmIngredientName").Value
-                                                     g.Rows(0).Cells("clmCost").Value = 300.0
-                                                     AnswerOk()
-                                                     DirectCast(d, frmIngredients).btnOK.PerformClick()
-                                                 End Sub)
+                   Answer(Of frmIngredients)(Sub(d)
+                                                 Dim g = d.IngredientsGrid
+                                                 shown = g.Rows(0).Cells("clmIngredientName").Value
+                                                 g.Rows(0).Cells("clmCost").Value = 300.0
+                                                 AnswerMessageBox()
+                                                 d.btnOK.PerformClick()
+                                             End Sub)
                    Invoke(f, "Block_Click", f.blocks(0), EventArgs.Empty)
                    Assert.Equal("Flour", shown)
                    Assert.Equal(300, f.ingredientProps.IngredientLine.Single().IngredientCost)
@@ -97,12 +72,11 @@ Public Class GridTests
         Ui.Run(Sub()
                    Dim f = StartMain()
                    Dim path = Workbook({"Name", "Percent", "Cost"}, {"Sugar", 1, 2.5})
-                   AnswerNamed("frmIngredients", Sub(d)
-                                                     Dim dlg = DirectCast(d, frmIngredients)
-                                                     Import(dlg.btnImportExcel, "ExcelImportDialog", path)
-                                                     AnswerOk()
-                                                     dlg.btnOK.PerformClick()
-                                                 End Sub)
+                   Answer(Of frmIngredients)(Sub(dlg)
+                                                 Import(dlg.btnImportExcel, "ExcelImportDialog", path)
+                                                 AnswerMessageBox()
+                                                 dlg.btnOK.PerformClick()
+                                             End Sub)
                    Invoke(f, "Block_Click", f.blocks(0), EventArgs.Empty)
                    Dim line = f.ingredientProps.IngredientLine.Single()
                    Assert.Equal("Sugar", line.IngredientName)
@@ -119,15 +93,14 @@ Public Class GridTests
                    f.packagingProps.PackagingLines = New List(Of PackagingLine) From {New PackagingLine With {.PackagingName = "Bag", .PackagingUsage = 1, .PackagingCost = 1}}
                    Dim revenue = GlobalVariables.Revenue, cogsBefore = GlobalVariables.COGS
                    Dim shown As New List(Of Object)
-                   AnswerNamed("frmProductsAndPackaging", Sub(d)
-                                                              Dim dlg = DirectCast(d, frmProductsAndPackaging)
-                                                              shown.Add(dlg.ProductsGrid.Rows(0).Cells("clmProductName").Value)
-                                                              shown.Add(dlg.PackagingGrid.Rows(0).Cells("clmPackagingName").Value)
-                                                              dlg.ProductsGrid.Rows(0).Cells("clmValue").Value = 20.0
-                                                              dlg.PackagingGrid.Rows(0).Cells("clmPackagingCost").Value = 5.0
-                                                              AnswerOk()
-                                                              dlg.btnOK.PerformClick()
-                                                          End Sub)
+                   Answer(Of frmProductsAndPackaging)(Sub(dlg)
+                                                          shown.Add(dlg.ProductsGrid.Rows(0).Cells("clmProductName").Value)
+                                                          shown.Add(dlg.PackagingGrid.Rows(0).Cells("clmPackagingName").Value)
+                                                          dlg.ProductsGrid.Rows(0).Cells("clmValue").Value = 20.0
+                                                          dlg.PackagingGrid.Rows(0).Cells("clmPackagingCost").Value = 5.0
+                                                          AnswerMessageBox()
+                                                          dlg.btnOK.PerformClick()
+                                                      End Sub)
                    Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
                    Assert.Equal({"Bread", "Bag"}, shown)
                    Assert.Equal(20, f.productProps.ProductLines.Single().Value)
@@ -143,13 +116,12 @@ Public Class GridTests
                    Dim f = StartMain()
                    Dim products = Workbook({"Product Name", "Percent", "Value"}, {"Bread", 1, 10})
                    Dim packaging = Workbook({"Name", "Price"}, {"Box", 1.5})
-                   AnswerNamed("frmProductsAndPackaging", Sub(d)
-                                                              Dim dlg = DirectCast(d, frmProductsAndPackaging)
-                                                              Import(dlg.btnLoadProductsFromExcel, "ExcelImportDialog5", products)
-                                                              Import(dlg.btnLoadPackagingFromExcel, "ExcelImportDialog5", packaging)
-                                                              AnswerOk()
-                                                              dlg.btnOK.PerformClick()
-                                                          End Sub)
+                   Answer(Of frmProductsAndPackaging)(Sub(dlg)
+                                                          Import(dlg.btnLoadProductsFromExcel, "ExcelImportDialog5", products)
+                                                          Import(dlg.btnLoadPackagingFromExcel, "ExcelImportDialog5", packaging)
+                                                          AnswerMessageBox()
+                                                          dlg.btnOK.PerformClick()
+                                                      End Sub)
                    Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
                    Assert.Equal({"Bread"}, f.productProps.ProductLines.Select(Function(p) p.ProductName))
                    Assert.Equal(10, f.productProps.ProductLines(0).Value)
@@ -172,10 +144,10 @@ Public Class GridTests
                                                   seen.Add(d.txtMake2.Text)
                                                   d.cboBlocks.SelectedIndex = 0
                                                   seen.Add(d.txtMake2.Text)
-                                                  AnswerOk()
+                                                  AnswerMessageBox()
                                                   d.SwapWithAlt2ToolStripMenuItem.PerformClick()
                                                   seen.AddRange({d.txtMake1.Text, d.txtType1.Text, d.txtType2.Text})
-                                                  AnswerOk()
+                                                  AnswerMessageBox()
                                                   d.ToolStripCloseSave.PerformClick()
                                               End Sub)
                    Assert.Equal({"", "Acme", "Acme", "Drum", alt1(0)}, seen)
