@@ -4,22 +4,13 @@ Imports ClosedXML.Excel
 ''' <summary>Exports and help documents, through the main window's menus as a user runs them.</summary>
 Public Class ExportTests
 
-    ''' <summary>
-    ''' Answers the next save dialog (Mono hosts it in a form of its own) with the given path, then
-    ''' runs andThen, which can answer what the export shows next.
-    ''' </summary>
-    Private Shared Sub SaveAs(target As String, Optional andThen As Action = Nothing)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "DialogForm")
-                                   If d Is Nothing Then Return
-                                   timer.Stop()
-                                   timer.Dispose()
-                                   d.Controls.OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith(Path.GetExtension(target))).Text = target
-                                   CType(d.AcceptButton, Button).PerformClick()
-                                   andThen?.Invoke()
-                               End Sub
-        timer.Start()
+    ''' <summary>Answers the next save dialog with the given path, then runs andThen (the next dialog's answer).</summary>
+    Private Shared Sub SaveAs(target As String, andThen As Action)
+        Ui.Answer(Of Form)(Sub(d)
+                               d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = target
+                               d.AcceptButton.PerformClick()
+                               andThen()
+                           End Sub, "DialogForm")
     End Sub
 
     Private Shared Function TempFile(extension As String) As String
@@ -32,7 +23,8 @@ Public Class ExportTests
         Ui.Run(Sub()
                    Dim f = StartMain()
                    AddOperation(f, "Mixing")
-                   SaveAs(target, Sub() Ui.AnswerMessageBox())
+                   Ui.AnswerFileDialog(target)
+                   Ui.AnswerMessageBox()
                    f.CopyBlockFlowDiagramToolStripMenuItem.PerformClick()
                End Sub)
         Using zip As New ZipArchive(File.OpenRead(target))
@@ -49,7 +41,7 @@ Public Class ExportTests
                    Dim f = StartMain()
                    AddOperation(f, "Mixing")
                    labels = f.dgvFinance.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value).Trim()).ToArray()
-                   SaveAs(target)
+                   Ui.AnswerFileDialog(target)
                    f.ExportPLToExcelToolStripMenuItem.PerformClick()
                End Sub)
         Using wb As New XLWorkbook(target)
@@ -74,7 +66,7 @@ Public Class ExportTests
                    Ui.Answer(Of frmAnalyzeBlocks)(Sub(w)
                                                       names = w.BlocksChart.Series.Cast(Of DataVisualization.Charting.Series)().Select(Function(s) s.Name).ToArray()
                                                       values = w.BlocksChart.Series(0).Points.Select(Function(p) p.YValues(0)).ToArray()
-                                                      SaveAs(gridFile, Sub() SaveAs(chartFile))
+                                                      SaveAs(gridFile, Sub() Ui.AnswerFileDialog(chartFile))
                                                       w.ToolStripExcelExport.PerformClick()
                                                       w.Close()
                                                   End Sub)
