@@ -54,20 +54,22 @@ Module OfficeConnection
         End If
 
         ' Create the PowerPoint application (late binding so no reference is required)
-        Dim powerpnt = Type.GetTypeFromProgID("PowerPoint.Application")
-        ' GetTypeFromProgID returns Nothing when the ProgID is not registered. The temp files
+        Dim ppt As Object = Nothing
+        Try
+            ppt = CreateObject("PowerPoint.Application")
+        Catch
+        End Try
+        ' CreateObject throws when no class is registered under the ProgID. The temp files
         ' captured above are removed here because the main Finally is not reached from this point.
-        If powerpnt Is Nothing Then
+        If ppt Is Nothing Then
             MessageBox.Show("Microsoft PowerPoint is not installed on this machine.", "Export", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             CleanupTempFiles(images)
             Return
         End If
 
-        Dim ppt As Object = Nothing
         Dim presentation As Object = Nothing
 
         Try
-            ppt = Activator.CreateInstance(powerpnt)
             ppt.Visible = True
 
             ' Create a new presentation
@@ -183,7 +185,7 @@ Module OfficeConnection
                 End Using
 
                 ' Open Excel
-                Process.Start(New ProcessStartInfo(sfd.FileName) With {.UseShellExecute = True})
+                OpenDocument(sfd.FileName)
             Catch ex As Exception
                 MessageBox.Show("Export failed: " & ex.Message, "Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -355,8 +357,8 @@ Module OfficeConnection
         End If
 
         'Strip currency symbols & separators
-        'Accepting commas, spaces, and leading $, €, £
-        s = s.Replace("$", "").Replace("€", "").Replace("£", "")
+        'Accepting commas, spaces, and leading $, €, £ or the current culture's symbol (¤ in the invariant one)
+        s = s.Replace("$", "").Replace("€", "").Replace("£", "").Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol, "")
         'Allow thousands separators
         s = s.Replace(",", "").Replace(" ", "")
 
@@ -463,12 +465,24 @@ Module OfficeConnection
 
                 End Using
 
-                Process.Start(New ProcessStartInfo(sfd.FileName) With {.UseShellExecute = True})
+                OpenDocument(sfd.FileName)
 
             Catch ex As Exception
                 MessageBox.Show("Error exporting chart: " & ex.Message, "Export Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens a saved document with its default program. Mono's shell execute refuses documents
+    ''' ("Access denied") even where xdg-open exists, so off Windows xdg-open is started directly.
+    ''' </summary>
+    Friend Sub OpenDocument(path As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & path & """")
+        Else
+            Process.Start(New ProcessStartInfo(path) With {.UseShellExecute = True})
+        End If
     End Sub
 
     ''' <summary>
