@@ -56,11 +56,10 @@ Public Class WindowTests
                                                Assert.Equal(margin, CDbl(table.Rows(5).Cells(4).Value), 6)
                                                Assert.NotEqual(CDbl(table.Rows(5).Cells(1).Value), CDbl(table.Rows(5).Cells(7).Value))
                                                table.CurrentCell = table.Rows(5).Cells(4)
-                                               w.Hide() ' Ui.AnswerMessageBox answers the first visible window: leave it the message box
                                                saved = Ui.AnswerMessageBox()
                                                Invoke(w, "ToolStripSaveScenario_Click", Nothing, EventArgs.Empty)
                                            End Sub)
-                   Assert.Contains("Scenario Saved", saved.Single())
+                   Assert.Contains("Scenario saved", saved.Single())
                    Assert.Equal(GlobalVariables.Revenue, GlobalVariables.Scenarios.Single().Revenue, 3)
                End Sub)
     End Sub
@@ -154,10 +153,9 @@ Public Class WindowTests
                                  Assert.NotEqual(npv, w.lblNPV.Text)
 
                                  w.dgvScenarios.Rows(1).Selected = True
-                                 w.Hide() ' Ui.AnswerMessageBox answers the first visible window: leave it the message box
                                  Dim asked = Ui.AnswerMessageBox(DialogResult.Yes)
                                  Invoke(w, "DeleteScenario_Click", Nothing, EventArgs.Empty)
-                                 Assert.Contains("Confirm Delete", asked.Single())
+                                 Assert.Contains("Delete scenario", asked.Single())
                                  Assert.Equal({first}, GlobalVariables.Scenarios)
                                  Assert.Equal(1, w.dgvScenarios.Rows.Count)
                              End Sub))
@@ -167,7 +165,6 @@ Public Class WindowTests
     Public Sub InvestorHubMonteCarloFillsStatistics()
         Ui.Run(Sub() OpenHub(Sub(w)
                                  w.btnRunMC.PerformClick()
-                                 w.Hide() ' Ui.AnswerMessageBox answers the first visible window: leave it the message box
                                  Dim done = Ui.AnswerMessageBox()
                                  Dim until = Now.AddSeconds(30)
                                  Do While done.Count = 0 AndAlso Now < until : Application.DoEvents() : Loop
