@@ -13,6 +13,8 @@ Public Module Ui
 
     Private Function StartWorker() As Thread
         Dim t As New Thread(Sub()
+                                ' A failure inside a dialog's timer ends the test instead of opening an error window.
+                                Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
                                 For Each a In Work.GetConsumingEnumerable()
                                     a()
                                 Next
