@@ -9,6 +9,7 @@ Imports System.Threading
 ''' </summary>
 Public Module Ui
     Private ReadOnly Work As New BlockingCollection(Of Action)
+    Private ReadOnly Pending As New List(Of System.Windows.Forms.Timer)
     Private ReadOnly Worker As Thread = StartWorker()
 
     Private Function StartWorker() As Thread
@@ -34,6 +35,9 @@ Public Module Ui
                          Catch ex As Exception
                              failure = ex
                          Finally
+                             ' Answers a test set up but never used end with it.
+                             For Each t In Pending.ToList() : t.Dispose() : Next
+                             Pending.Clear()
                              Application.DoEvents()
                              For Each f In Application.OpenForms.Cast(Of Form)().ToList()
                                  f.Dispose()
@@ -53,12 +57,13 @@ Public Module Ui
     ''' </summary>
     Public Sub Answer(Of T As Form)(handler As Action(Of T), Optional typeName As String = Nothing)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        Pending.Add(timer)
         AddHandler timer.Tick, Sub()
                                    Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(
                                        Function(x) x.Visible AndAlso (typeName Is Nothing OrElse x.GetType().Name = typeName))
                                    If f Is Nothing Then Return
-                                   timer.Stop()
                                    timer.Dispose()
+                                   Pending.Remove(timer)
                                    handler(f)
                                End Sub
         timer.Start()
