@@ -49,7 +49,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub PropertyGridEditRecalculatesAndImagePathFallsBackToTheOperationIcon()
+    Public Sub PropertyGridEditRecalculatesAndImagePickerSetsTheBlockImage()
         Ui.Run(Sub()
                    Dim f = ProjectWithCosts()
                    Dim block = f.blocks(1)
@@ -65,10 +65,21 @@ Public Class MainWindowTests
                    Invoke(f, "PropertyGrid_PropertyValueChanged", f.propGrid, New PropertyValueChangedEventArgs(items.First(Function(i) i.Label <> "Path to Block Image"), 1.0))
                    Assert.True(PnLValue(f, "Operating Profit") < profit)
 
+                   ' The image picker returns the chosen file, and the block shows it.
+                   Dim picture = IO.Path.Combine(IO.Path.GetTempPath(), "block-picture.png")
+                   Using bmp As New Bitmap(7, 5) : bmp.Save(picture) : End Using
+                   Dim pathItem = items.First(Function(i) i.Label = "Path to Block Image")
+                   Dim editor = DirectCast(pathItem.PropertyDescriptor.GetEditor(GetType(Drawing.Design.UITypeEditor)), Drawing.Design.UITypeEditor)
+                   AnswerFileDialog(picture)
+                   unit.ImagePath = CStr(editor.EditValue(Nothing, Nothing, ""))
+                   Invoke(f, "PropertyGrid_PropertyValueChanged", f.propGrid, New PropertyValueChangedEventArgs(pathItem, ""))
+                   Assert.Equal(New Size(7, 5), block.Image.Size)
+
+                   ' A path that is gone falls back to the operation's own icon.
                    block.Image = Nothing
                    unit.Name = "Premix"
                    unit.ImagePath = "/nowhere/premix.png"
-                   Invoke(f, "PropertyGrid_PropertyValueChanged", f.propGrid, New PropertyValueChangedEventArgs(items.First(Function(i) i.Label = "Path to Block Image"), ""))
+                   Invoke(f, "PropertyGrid_PropertyValueChanged", f.propGrid, New PropertyValueChangedEventArgs(pathItem, ""))
                    Assert.NotNull(block.Image)
                End Sub)
     End Sub
