@@ -154,17 +154,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub SaveAsNewAndOpenRoundTripTheProject()
+    Public Sub SaveAsSaveNewAndOpenRoundTripTheProject()
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "roundtrip-project.json")
         File.Delete(path)
         Ui.Run(Sub()
                    Dim f = ProjectWithCosts()
-                   DirectCast(f.blocks(1).Tag, UnitProps).FreeText = "RPM = 6000"
                    AnswerFileDialog(path)
                    AnswerMessageBox()
                    f.SaveAsToolStripMenuItem.PerformClick()
                    Assert.True(File.Exists(path))
                    Assert.EndsWith(path, f.Text)
+                   ' Save writes to the file Save As chose.
+                   DirectCast(f.blocks(1).Tag, UnitProps).FreeText = "RPM = 6000"
+                   f.ToolStripSave.PerformClick()
 
                    AnswerMessageBox(DialogResult.Yes)
                    f.NewToolStripMenuItem.PerformClick()
