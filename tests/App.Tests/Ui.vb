@@ -13,6 +13,8 @@ Public Module Ui
     Private ReadOnly Worker As Thread = StartWorker()
 
     Private Function StartWorker() As Thread
+        ' Documents the program opens (exports, help) go to xdg-open; no viewer is started in tests.
+        Environment.SetEnvironmentVariable("BROWSER", "true")
         Dim t As New Thread(Sub()
                                 ' A failure inside a dialog's timer ends the test instead of opening an error window.
                                 Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
