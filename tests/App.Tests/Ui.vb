@@ -15,6 +15,8 @@ Public Module Ui
     Private Function StartWorker() As Thread
         ' Documents the program opens (exports, help) go to xdg-open; no viewer is started in tests.
         Environment.SetEnvironmentVariable("BROWSER", "true")
+        ' Mono's file dialogs open in the desktop folder and refuse every file name while it is missing.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory, Environment.SpecialFolderOption.DoNotVerify))
         Dim t As New Thread(Sub()
                                 ' A failure inside a dialog's timer ends the test instead of opening an error window.
                                 Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
