@@ -178,7 +178,7 @@ Public Class frmInflation
     ''' This only recolours existing values against the new target. It does not recompute margins.
     ''' </summary>
     Private Sub nudTarget_ValueChanged(sender As Object, e As EventArgs) Handles nudTarget.ValueChanged
-        For r = 1 To dgvSensitivity.Rows.Count - 1
+        For r = 0 To dgvSensitivity.Rows.Count - 1
             For c = 1 To dgvSensitivity.ColumnCount - 1
                 Dim margin As Double = CDbl(dgvSensitivity.Rows(r).Cells(c).Value)
                 dgvSensitivity.Rows(r).Cells(c).Style.ForeColor = If(margin >= (nudTarget.Value / 100), Color.Green, Color.Red)

@@ -998,7 +998,7 @@ Public Class frmInvestorHub
         Dim baseCOGS As Double = GetValueFromGrid(dgvPnL, "COGS")
         Dim baseOPEX As Double = GetValueFromGrid(dgvPnL, "Operating Expenses")
         Dim baseDepreciation As Double = GetValueFromGrid(dgvPnL, "Depreciation")
-        Dim investment As Double = 1000 * 1000 ' $M → $
+        Dim investment As Double = GetValueFromGrid(dgvPnL, "Total Capital Investment")
 
         If investment <= 0 Then
             MessageBox.Show("CapEx must be > 0 for ROI simulation.", "Monte Carlo", MessageBoxButtons.OK, MessageBoxIcon.Warning)

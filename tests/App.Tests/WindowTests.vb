@@ -83,6 +83,9 @@ Public Class WindowTests
     Public Sub InflationFillsMarginsByYear()
         Ui.Run(Sub()
                    Dim f = BuildProject()
+                   ' At 1600 t the first volume row, 100 t, still makes a profit.
+                   f.showVolume.Value = 1600
+                   f.CalculateMassBalanceAndPnL(1600)
                    Dim margin = GlobalVariables.OperatingMargin
                    Drive(Of frmInflation)(f, "btnInflation_Click", Sub(w)
                                                                        w.dgvSelectToModify.Rows(0).Cells(3).Value = "5"
@@ -90,6 +93,10 @@ Public Class WindowTests
                                                                        ' Row 4 is the project's volume; costs rising 5% a year lower the margin.
                                                                        Assert.Equal(margin, CDbl(w.dgvSensitivity.Rows(4).Cells(1).Value), 6)
                                                                        Assert.True(CDbl(w.dgvSensitivity.Rows(4).Cells(7).Value) < margin)
+                                                                       ' A target between the first volume row's year 1 and year 7 margins recolours that row too.
+                                                                       Dim first = w.dgvSensitivity.Rows(0).Cells
+                                                                       w.nudTarget.Value = CDec((CDbl(first(1).Value) + CDbl(first(7).Value)) * 50)
+                                                                       Assert.Equal({Color.Green, Color.Red}, {first(1).Style.ForeColor, first(7).Style.ForeColor})
                                                                    End Sub)
                End Sub)
     End Sub
@@ -168,7 +175,9 @@ Public Class WindowTests
                                  Dim done = Ui.AnswerMessageBox()
                                  Dim until = Now.AddSeconds(30)
                                  Do While done.Count = 0 AndAlso Now < until : Application.DoEvents() : Loop
-                                 Assert.StartsWith("Average ROI:", w.lblStats.Text)
+                                 ' The histogram centres on the scenario's own ROI, operating profit over its capital.
+                                 Dim average = Double.Parse(w.lblStats.Text.Split(":"c, "%"c)(1), Globalization.CultureInfo.CurrentCulture)
+                                 Assert.InRange(average, GlobalVariables.Scenarios(0).ROI - 3, GlobalVariables.Scenarios(0).ROI + 3)
                                  Assert.Equal(1000, w.chartMC.Series("ROI Histogram").Points.Sum(Function(p) p.YValues(0)))
                              End Sub))
     End Sub
