@@ -91,7 +91,12 @@ Partial Public Class Form1
         EnsureFixedBlocks()
 
         ' The P&L is recalculated from the default volume of the new ProcessProps.
+        showVolume.Value = processProps.AnnualVolume
         CalculateMassBalanceAndPnL(processProps.AnnualVolume)
+        UpdateFinanceGrid(processProps.AnnualVolume)
+        ' The new project has no file yet, so Save asks for one.
+        currentFilePath = Nothing
+        Me.Text = $"TEA Navigator v{Application.ProductVersion} - Block Diagram | Finance | TEA Modeling - License for: {LicenseUserName}  {currentFilePath}"
         ' The scenario button stays disabled until something enables it again.
         ToolStripSaveScenario.Enabled = False
 
@@ -531,6 +536,8 @@ Partial Public Class Form1
                 processProps = equipmentAltForm.ThisProcessProps
 
                 equipmentAltProps.EquipmentAltLine = equipmentAltForm.EquipmentAltLines.ToList
+                CalculateMassBalanceAndPnL(processProps.AnnualVolume)
+                UpdateFinanceGrid(processProps.AnnualVolume)
 
                 MessageBox.Show("Alternative equipment information was updated.", "Alternative Equipment", MessageBoxButtons.OK)
                 ' The update is written straight to disk. With no current path, this opens the

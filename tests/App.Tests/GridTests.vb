@@ -136,7 +136,9 @@ Public Class GridTests
                    Dim seen As New List(Of String), alt1 As String() = Nothing
                    Dim project = IO.Path.GetTempFileName()
                    f.GetType().GetField("currentFilePath", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, project)
+                   Dim profit As Double
                    WithEquipmentComparison(f, Sub(d)
+                                                  profit = PnLValue(f, "Operating Profit")
                                                   d.cboBlocks.SelectedIndex = 0
                                                   alt1 = {d.txtType1.Text, d.txtCost1.Text}
                                                   d.txtMake2.Text = "Acme" : d.txtType2.Text = "Drum" : d.txtCost2.Text = "5000"
@@ -156,6 +158,8 @@ Public Class GridTests
                    Dim unit = DirectCast(f.blocks(1).Tag, UnitProps)
                    Assert.Equal(("Acme", 5000.0), (unit.EquipmentMake, unit.EquipmentCost))
                    Assert.Contains("Acme", File.ReadAllText(project))
+                   ' The main window's P&L follows: one unit, depreciated over 10 years.
+                   Assert.Equal(profit + (CDbl(alt1(1)) - 5000) / 10, PnLValue(f, "Operating Profit"), 2)
                End Sub)
     End Sub
 

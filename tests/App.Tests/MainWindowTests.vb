@@ -172,6 +172,15 @@ Public Class MainWindowTests
                    f.NewToolStripMenuItem.PerformClick()
                    Assert.Equal({"Ingredients", "Products"}, Operations(f))
                    Assert.Empty(f.productProps.ProductLines)
+                   ' The main window shows the new project, which has no file yet: Save asks for one.
+                   Assert.Equal((0.0, 100D), (PnLValue(f, "Revenue"), f.showVolume.Value))
+                   Assert.DoesNotContain(path, f.Text)
+                   Dim newPath = IO.Path.ChangeExtension(path, ".new.json")
+                   AnswerFileDialog(newPath)
+                   AnswerMessageBox()
+                   f.ToolStripSave.PerformClick()
+                   Assert.True(File.Exists(newPath))
+                   File.Delete(newPath)
 
                    AnswerFileDialog(path)
                    f.OpenToolStripMenuItem.PerformClick()
