@@ -504,6 +504,12 @@ Module OfficeConnection
     Private Function CaptureControlAsPng(ctrl As Control, baseName As String) As String
         Dim bmp As New Bitmap(ctrl.Width, ctrl.Height)
         ctrl.DrawToBitmap(bmp, New Rectangle(0, 0, ctrl.Width, ctrl.Height))
+        ' Mono's DrawToBitmap leaves out child controls (the diagram's blocks), so they are drawn over it, back to front.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            For Each child As Control In ctrl.Controls.Cast(Of Control)().Reverse()
+                child.DrawToBitmap(bmp, child.Bounds)
+            Next
+        End If
         Dim pngPath = Path.Combine(Path.GetTempPath(), $"{Guid.NewGuid()}_{baseName}.png")
         bmp.Save(pngPath, System.Drawing.Imaging.ImageFormat.Png)
         bmp.Dispose()
@@ -515,8 +521,11 @@ Module OfficeConnection
         Dim origHeight = grid.Height
         Dim origWidth = grid.Width
         Dim origFirstDisplayedRow = grid.FirstDisplayedScrollingRowIndex
+        Dim origDock = grid.Dock
 
         Try
+            ' A docked grid snaps back to its parent's size, so it is undocked while it is captured.
+            grid.Dock = DockStyle.None
             ' Compute the total height needed
             Dim totalRowsHeight As Integer = grid.ColumnHeadersHeight
             For Each row As DataGridViewRow In grid.Rows
@@ -550,6 +559,7 @@ Module OfficeConnection
             ' Restore control size and scroll
             grid.Height = origHeight
             grid.Width = origWidth
+            grid.Dock = origDock
             If origFirstDisplayedRow >= 0 AndAlso origFirstDisplayedRow < grid.RowCount Then
                 Try
                     grid.FirstDisplayedScrollingRowIndex = origFirstDisplayedRow

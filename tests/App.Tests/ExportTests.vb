@@ -20,16 +20,23 @@ Public Class ExportTests
     <Fact>
     Public Sub PowerPointExportWritesPnLAndDiagramSlides()
         Dim target = TempFile(".pptx")
+        Dim columnsWidth As Integer, block As Rectangle
         Ui.Run(Sub()
                    Dim f = StartMain()
                    AddOperation(f, "Mixing")
+                   columnsWidth = f.dgvFinance.Columns.Cast(Of DataGridViewColumn)().Sum(Function(c) c.Width)
+                   block = f.blocks(1).Bounds
                    Ui.AnswerFileDialog(target)
                    Ui.AnswerMessageBox()
                    f.CopyBlockFlowDiagramToolStripMenuItem.PerformClick()
                End Sub)
         Using zip As New ZipArchive(File.OpenRead(target))
             Assert.Equal({"slide1.png", "slide2.png"}, zip.Entries.Select(Function(e) e.FullName).ToArray())
-            Assert.All(zip.Entries, Sub(e) Assert.True(e.Length > 0))
+            ' The P&L slide holds both columns; the diagram slide holds the block, light blue, where it stands.
+            Using pnl As New Bitmap(zip.Entries(0).Open()), diagram As New Bitmap(zip.Entries(1).Open())
+                Assert.True(pnl.Width >= columnsWidth)
+                Assert.Equal(Color.LightBlue.ToArgb(), diagram.GetPixel(block.Left + 2, block.Top + 2).ToArgb())
+            End Using
         End Using
     End Sub
 
