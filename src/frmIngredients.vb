@@ -35,6 +35,8 @@ Public Class frmIngredients
 
     IngredientsGrid.AllowUserToAddRows = True
     IngredientsGrid.AllowUserToDeleteRows = True
+    ' Mono's new-row line loses what is typed (see AddLineOnNewRowEntry).
+    If Type.GetType("Mono.Runtime") IsNot Nothing Then AddLineOnNewRowEntry(IngredientsGrid, bs)
 
     IngredientsGrid.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
 
@@ -49,6 +51,39 @@ Public Class frmIngredients
 
   End Sub
 
+  ''' <summary>
+  ''' Mono only. There, entering the new-row line of a bound grid adds two blank lines and loses what
+  ''' is typed. So the line is added to the list as soon as it is entered, and is edited like any other.
+  ''' </summary>
+  Friend Shared Sub AddLineOnNewRowEntry(grid As DataGridView, bs As BindingSource)
+    AddHandler grid.CurrentCellChanged,
+      Sub()
+        Dim cell = grid.CurrentCellAddress
+        If grid.AllowUserToAddRows AndAlso cell.Y = bs.Count Then
+          grid.CurrentCell = Nothing
+          grid.AllowUserToAddRows = False : CType(bs.List, IBindingList).AddNew() : grid.AllowUserToAddRows = True
+          grid.CurrentCell = grid(cell.X, cell.Y)
+        End If
+      End Sub
+  End Sub
+
+  ''' <summary>
+  ''' Mono only. Removes lines from the list a grid is bound to, as Mono's Rows.Remove leaves them
+  ''' there. The grid is refreshed once all are gone: while each goes, Mono moves its current cell
+  ''' through the other lines, and an edit begun there is written to the wrong line.
+  ''' </summary>
+  Friend Shared Sub RemoveLines(grid As DataGridView, lines As IEnumerable(Of Object))
+    Dim bs = DirectCast(grid.DataSource, BindingSource)
+    Dim items = lines.ToList()
+    grid.CurrentCell = Nothing
+    bs.RaiseListChangedEvents = False
+    For Each item In items
+      bs.Remove(item)
+    Next
+    bs.RaiseListChangedEvents = True
+    bs.ResetBindings(False)
+  End Sub
+
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         ' Commits any cell still being edited, so a value the user is typing is included in the
         ' total.
@@ -56,6 +91,11 @@ Public Class frmIngredients
         IngredientsGrid.EndEdit()
         If bs IsNot Nothing Then
             bs.EndEdit()
+        End If
+        ' Under Mono a line is added as soon as the new-row line is entered (see Load); lines left blank go.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            RemoveLines(IngredientsGrid, IngredientLines.Where(Function(l) l.IngredientName = "" AndAlso l.IngredientNumber = "" AndAlso
+                            l.IngredientPercent = 0 AndAlso l.IngredientCost = 0 AndAlso l.IngredientComment = ""))
         End If
 
         ' Total ingredient percent check (total should be 100%)
@@ -87,6 +127,11 @@ Public Class frmIngredients
     If IngredientsGrid.SelectedRows.Count = 0 Then Exit Sub
     If MessageBox.Show($"Delete {IngredientsGrid.SelectedRows.Count} row(s)?",
                        "Confirm", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+      ' Mono's Rows.Remove leaves the line in the list (see RemoveLines).
+      If Type.GetType("Mono.Runtime") IsNot Nothing Then
+        RemoveLines(IngredientsGrid, IngredientsGrid.SelectedRows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.DataBoundItem))
+        Exit Sub
+      End If
       For Each row As DataGridViewRow In IngredientsGrid.SelectedRows
         ' The uncommitted new row has no list item behind it, and Rows.Remove does not accept it.
         If Not row.IsNewRow Then

@@ -80,6 +80,11 @@ Public Class frmProductsAndPackaging
         PackagingGrid.AllowUserToAddRows = True
         PackagingGrid.AllowUserToDeleteRows = True
         PackagingGrid.EditMode = DataGridViewEditMode.EditOnEnter
+        ' Mono's new-row line loses what is typed (see frmIngredients.AddLineOnNewRowEntry).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            frmIngredients.AddLineOnNewRowEntry(ProductsGrid, bsProducts)
+            frmIngredients.AddLineOnNewRowEntry(PackagingGrid, bsPackaging)
+        End If
 
 
         clmPercent.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -105,6 +110,13 @@ Public Class frmProductsAndPackaging
 
         bsProducts?.EndEdit()
         bsPackaging?.EndEdit()
+        ' Under Mono a line is added as soon as a new-row line is entered (see Load); lines left blank go.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            frmIngredients.RemoveLines(ProductsGrid, ProductLines.Where(Function(l) l.ProductName = "" AndAlso l.ProductNumber = "" AndAlso
+                                           l.Percent = 0 AndAlso l.Value = 0 AndAlso l.Comment = ""))
+            frmIngredients.RemoveLines(PackagingGrid, PackagingLines.Where(Function(l) l.PackagingName = "" AndAlso l.PackagingNumber = "" AndAlso
+                                           l.PackagingCost = 0 AndAlso l.PackagingUsage = 0 AndAlso l.PackagingComment = ""))
+        End If
 
 
         ' validations go here.
@@ -148,11 +160,16 @@ Public Class frmProductsAndPackaging
                                      "Confirm", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If result <> DialogResult.Yes Then Return
+        ' Mono's Rows.Remove leaves the line in the list (see frmIngredients.RemoveLines).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            frmIngredients.RemoveLines(grid, grid.SelectedRows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.DataBoundItem))
+            Return
+        End If
 
         For Each r As DataGridViewRow In grid.SelectedRows
             ' The new-row placeholder is not bound to an item, so it cannot be removed.
             If Not r.IsNewRow Then
-                ' This removes the bound object from the BindingList
+                ' On .NET this removes the bound object from the BindingList (Mono's does not, see above)
                 grid.Rows.Remove(r)
             End If
         Next

@@ -34,6 +34,28 @@ Public Module Dialogs
         f.ToolStripEquipment.PerformClick()
     End Sub
 
+    ''' <summary>Types a line into a grid's new-row line as a user does: a cell, Tab, the next cell, ..., Enter.</summary>
+    Public Sub TypeLine(g As DataGridView, ParamArray cells() As String)
+        g.CurrentCell = g(0, g.NewRowIndex)
+        For i = 0 To cells.Length - 1
+            If i > 0 Then Invoke(g, "ProcessTabKey", Keys.Tab)
+            g.BeginEdit(True)
+            g.EditingControl.Text = cells(i)
+            g.NotifyCurrentCellDirty(True)
+        Next
+        Invoke(g, "ProcessEnterKey", Keys.Enter)
+    End Sub
+
+    ''' <summary>Selects a whole line and deletes it from the grid's context menu (right-click), answering Yes.</summary>
+    Public Sub DeleteLine(g As DataGridView, row As Integer)
+        g.ClearSelection()
+        g.Rows(row).Selected = True
+        ' A right-click reaches the grid as this message, which opens its menu.
+        Invoke(g, "WndProc", Message.Create(g.Handle, &H7B, g.Handle, IntPtr.Zero))
+        AnswerMessageBox(DialogResult.Yes)
+        g.ContextMenuStrip.Items(0).PerformClick()
+    End Sub
+
     ''' <summary>Lets the windows run until done says so, for at most 30 seconds.</summary>
     Public Sub PumpUntil(done As Func(Of Boolean))
         Dim deadline = Now.AddSeconds(30)
@@ -64,6 +86,60 @@ Public Class GridTests
                    Assert.Equal("Flour", shown)
                    Assert.Equal(300, f.ingredientProps.IngredientLine.Single().IngredientCost)
                    Assert.True(GlobalVariables.COGS > cogsBefore)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IngredientsTypedAndDeletedLinesReachTheProjectAndPnL()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   ' Without startup losses and cleaning, Raw materials is the ingredient lines alone.
+                   Field(f, "processProps").StartupScheduledHours = 0
+                   f.ingredientProps.IngredientLine = New List(Of IngredientLine) From {
+                       New IngredientLine With {.IngredientName = "Berries", .IngredientPercent = 30, .IngredientCost = 1500},
+                       New IngredientLine With {.IngredientName = "Sugar", .IngredientPercent = 10, .IngredientCost = 700}}
+                   Dim warning As List(Of String) = Nothing
+                   Answer(Of frmIngredients)(Sub(d)
+                                                 TypeLine(d.IngredientsGrid, "Oat base", "ING", "60", "400")
+                                                 DeleteLine(d.IngredientsGrid, 1)
+                                                 warning = AnswerMessageBox()
+                                                 AnswerMessageBox()
+                                                 d.btnOK.PerformClick()
+                                             End Sub)
+                   Invoke(f, "Block_Click", f.blocks(0), EventArgs.Empty)
+                   Assert.Equal("Material Balance Warning: Total Ingredients Percentages is 90", warning.Single())
+                   Dim lines = f.ingredientProps.IngredientLine
+                   Assert.Equal({"Berries", "Oat base"}, lines.Select(Function(l) l.IngredientName))
+                   Assert.Equal(("ING", 60.0, 400.0), (lines(1).IngredientNumber, lines(1).IngredientPercent, lines(1).IngredientCost))
+                   ' 100 t: 30% at $1,500 a ton and 60% at $400 a ton.
+                   Assert.Equal(30 * 1500 + 60 * 400, PnLValue(f, "Raw materials"), 2)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProductsAndPackagingTypedAndDeletedLinesReachTheProjectAndPnL()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   f.productProps.ProductLines = New List(Of ProductLine) From {
+                       New ProductLine With {.ProductName = "Bread", .Percent = 70, .Value = 10},
+                       New ProductLine With {.ProductName = "Cake", .Percent = 20, .Value = 30}}
+                   f.packagingProps.PackagingLines = New List(Of PackagingLine) From {New PackagingLine With {.PackagingName = "Carton", .PackagingUsage = 1, .PackagingCost = 600}}
+                   Answer(Of frmProductsAndPackaging)(Sub(d)
+                                                          TypeLine(d.ProductsGrid, "Rolls", "R1", "30", "4", "fresh")
+                                                          DeleteLine(d.ProductsGrid, 1)
+                                                          TypeLine(d.PackagingGrid, "Tray", "T1", "2", "3", "")
+                                                          DeleteLine(d.PackagingGrid, 0)
+                                                          AnswerMessageBox()
+                                                          d.btnOK.PerformClick()
+                                                      End Sub)
+                   Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
+                   Dim products = f.productProps.ProductLines, packaging = f.packagingProps.PackagingLines
+                   Assert.Equal({"Bread", "Rolls"}, products.Select(Function(l) l.ProductName))
+                   Assert.Equal(("R1", 30.0, 4.0, "fresh"), (products(1).ProductNumber, products(1).Percent, products(1).Value, products(1).Comment))
+                   Assert.Equal({"Tray"}, packaging.Select(Function(l) l.PackagingName))
+                   Assert.Equal(("T1", 2.0, 3.0), (packaging(0).PackagingNumber, packaging(0).PackagingUsage, packaging(0).PackagingCost))
+                   ' 100 t: 70% at $10 and 30% at $4 a ton; 2 trays at $3 a ton.
+                   Assert.Equal((70 * 10 + 30 * 4, 2 * 3 * 100), (PnLValue(f, "Revenue"), PnLValue(f, "Packaging Materials")))
                End Sub)
     End Sub
 
