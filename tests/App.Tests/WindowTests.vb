@@ -175,9 +175,9 @@ Public Class WindowTests
                                  Dim done = Ui.AnswerMessageBox()
                                  Dim until = Now.AddSeconds(30)
                                  Do While done.Count = 0 AndAlso Now < until : Application.DoEvents() : Loop
-                                 ' The histogram centres on the scenario's own ROI, operating profit over its capital.
+                                 ' The histogram centres on the scenario's own ROI, operating profit over its capital, within 3%.
                                  Dim average = Double.Parse(w.lblStats.Text.Split(":"c, "%"c)(1), Globalization.CultureInfo.CurrentCulture)
-                                 Assert.InRange(average, GlobalVariables.Scenarios(0).ROI - 3, GlobalVariables.Scenarios(0).ROI + 3)
+                                 Assert.InRange(average, GlobalVariables.Scenarios(0).ROI * 0.97, GlobalVariables.Scenarios(0).ROI * 1.03)
                                  Assert.Equal(1000, w.chartMC.Series("ROI Histogram").Points.Sum(Function(p) p.YValues(0)))
                              End Sub))
     End Sub
