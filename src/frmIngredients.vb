@@ -84,6 +84,15 @@ Public Class frmIngredients
     bs.ResetBindings(False)
   End Sub
 
+  ''' <summary>
+  ''' Mono only. There, ending an edit parses the edit box's text even when nothing was typed, and
+  ''' shown text such as "$4,000.00" or "2,300,000" does not parse back, so the cell cannot be left.
+  ''' The edit box starts with the stored value instead ("4000"), which a cell left unchanged keeps.
+  ''' </summary>
+  Friend Shared Sub EditStoredValue(grid As DataGridView)
+    AddHandler grid.EditingControlShowing, Sub(s, e) e.Control.Text = Convert.ToString(grid.CurrentCell.Value)
+  End Sub
+
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         ' Commits any cell still being edited, so a value the user is typing is included in the
         ' total.

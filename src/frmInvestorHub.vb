@@ -31,6 +31,8 @@ Public Class frmInvestorHub
             GlobalVariables.Scenarios.Add(baseScenario)
         End If
 
+        ' Mono parses "2,300,000" back when a cell is left untouched (see frmIngredients.EditStoredValue).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then frmIngredients.EditStoredValue(dgvCashflow)
         PopulateScenarioGrid()
 
         'Automatically load the first scenario (if any)
@@ -421,6 +423,8 @@ Public Class frmInvestorHub
             .Rows(CInt(CashflowRow.Capex)).ReadOnly = False         ' free input for each year
             .Rows(CInt(CashflowRow.Adjustments)).ReadOnly = False
             .Rows(CInt(CashflowRow.FundRaising)).ReadOnly = False
+            ' Mono began an edit on Revenue / Year 0 as the rows were added, before it was read-only.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then .CancelEdit()
 
             ' 5.  Initialise empty numeric formatting
             '    (already set through .DefaultCellStyle but enforce anyway)

@@ -84,6 +84,9 @@ Public Class frmProductsAndPackaging
         If Type.GetType("Mono.Runtime") IsNot Nothing Then
             frmIngredients.AddLineOnNewRowEntry(ProductsGrid, bsProducts)
             frmIngredients.AddLineOnNewRowEntry(PackagingGrid, bsPackaging)
+            ' Mono parses "$4,000.00" back when a cell is left untouched (see frmIngredients.EditStoredValue).
+            frmIngredients.EditStoredValue(ProductsGrid)
+            frmIngredients.EditStoredValue(PackagingGrid)
         End If
 
 

@@ -144,6 +144,26 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub ProductsValueCellLeftWithoutTypingKeepsItsValue()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   f.productProps.ProductLines = New List(Of ProductLine) From {New ProductLine With {.ProductName = "Smoothie", .Percent = 100, .Value = 4000}}
+                   Answer(Of frmProductsAndPackaging)(Sub(d)
+                                                          Dim g = d.ProductsGrid
+                                                          g.CurrentCell = g("clmValue", 0)
+                                                          g.BeginEdit(True)
+                                                          Dim invalid = AnswerMessageBox()
+                                                          Invoke(g, "ProcessTabKey", Keys.Tab)
+                                                          Assert.Empty(invalid)
+                                                          Assert.Equal("clmComment", g.CurrentCell.OwningColumn.Name)
+                                                          d.btnOK.PerformClick()
+                                                      End Sub)
+                   Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
+                   Assert.Equal(("Smoothie", 4000.0), (f.productProps.ProductLines.Single().ProductName, f.productProps.ProductLines.Single().Value))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IngredientsImportFromExcelAddsLines()
         Ui.Run(Sub()
                    Dim f = StartMain()

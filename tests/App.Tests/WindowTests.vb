@@ -169,6 +169,25 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub InvestorHubCashFlowTakesACapitalInvestmentTypedInYear2()
+        Ui.Run(Sub() OpenHub(Sub(w)
+                                 ' Row 3 is Capital Investment, row 7 Cash at the end of the period.
+                                 Dim g = w.dgvCashflow
+                                 Dim cashEnd = CDbl(g(2, 7).Value)
+                                 ' Clicks Capital Investment in Year 0 (the scenario's, over 1,000) and then in Year 2, as a user does.
+                                 For Each column In {0, 2}
+                                     Dim r = g.GetCellDisplayRectangle(column, 3, False)
+                                     Invoke(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0))
+                                 Next
+                                 Assert.Equal(New Point(2, 3), g.CurrentCellAddress)
+                                 g.BeginEdit(True)
+                                 g.EditingControl.Text = "5000"
+                                 Invoke(g, "ProcessTabKey", Keys.Tab)
+                                 Assert.Equal(cashEnd - 5000, CDbl(g(2, 7).Value))
+                             End Sub))
+    End Sub
+
+    <Fact>
     Public Sub InvestorHubMonteCarloFillsStatistics()
         Ui.Run(Sub() OpenHub(Sub(w)
                                  w.btnRunMC.PerformClick()
