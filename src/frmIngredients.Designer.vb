@@ -47,7 +47,7 @@ Partial Class frmIngredients
         btnCancel.Location = New Point(952, 522)
         btnCancel.Margin = New Padding(3, 4, 3, 4)
         btnCancel.Name = "btnCancel"
-        btnCancel.Size = New Size(75, 29)
+        btnCancel.Size = New Size(75, 35)
         btnCancel.TabIndex = 13
         btnCancel.Text = "Cancel"
         btnCancel.UseVisualStyleBackColor = True
@@ -58,7 +58,7 @@ Partial Class frmIngredients
         btnOK.Location = New Point(860, 522)
         btnOK.Margin = New Padding(3, 4, 3, 4)
         btnOK.Name = "btnOK"
-        btnOK.Size = New Size(75, 29)
+        btnOK.Size = New Size(75, 35)
         btnOK.TabIndex = 12
         btnOK.Text = "OK"
         btnOK.UseVisualStyleBackColor = True

@@ -206,7 +206,7 @@ Partial Class frmInvestorHub
         btnHelp.Font = New Font("Segoe UI", 9F, FontStyle.Bold, GraphicsUnit.Point, CByte(0))
         btnHelp.Location = New Point(274, 395)
         btnHelp.Name = "btnHelp"
-        btnHelp.Size = New Size(30, 29)
+        btnHelp.Size = New Size(30, 35)
         btnHelp.TabIndex = 10
         btnHelp.Text = "?"
         btnHelp.UseVisualStyleBackColor = True
@@ -227,7 +227,7 @@ Partial Class frmInvestorHub
         ' 
         btnRunMC.Location = New Point(365, 174)
         btnRunMC.Name = "btnRunMC"
-        btnRunMC.Size = New Size(155, 29)
+        btnRunMC.Size = New Size(155, 35)
         btnRunMC.TabIndex = 12
         btnRunMC.Text = "Run Simulation"
         btnRunMC.UseVisualStyleBackColor = True

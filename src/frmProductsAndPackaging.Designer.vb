@@ -109,7 +109,7 @@ Partial Class frmProductsAndPackaging
         btnOK.Location = New Point(869, 767)
         btnOK.Margin = New Padding(3, 4, 3, 4)
         btnOK.Name = "btnOK"
-        btnOK.Size = New Size(75, 28)
+        btnOK.Size = New Size(75, 35)
         btnOK.TabIndex = 13
         btnOK.Text = "OK"
         btnOK.UseVisualStyleBackColor = True
@@ -121,7 +121,7 @@ Partial Class frmProductsAndPackaging
         btnCancel.Location = New Point(950, 767)
         btnCancel.Margin = New Padding(3, 4, 3, 4)
         btnCancel.Name = "btnCancel"
-        btnCancel.Size = New Size(75, 29)
+        btnCancel.Size = New Size(75, 35)
         btnCancel.TabIndex = 15
         btnCancel.Text = "Cancel"
         btnCancel.UseVisualStyleBackColor = True
@@ -197,7 +197,7 @@ Partial Class frmProductsAndPackaging
         ' 
         btnLoadProductsFromExcel.Location = New Point(803, 115)
         btnLoadProductsFromExcel.Name = "btnLoadProductsFromExcel"
-        btnLoadProductsFromExcel.Size = New Size(222, 30)
+        btnLoadProductsFromExcel.Size = New Size(222, 35)
         btnLoadProductsFromExcel.TabIndex = 17
         btnLoadProductsFromExcel.Text = "Load Prodcuts From Excel"
         btnLoadProductsFromExcel.UseVisualStyleBackColor = True
@@ -206,7 +206,7 @@ Partial Class frmProductsAndPackaging
         ' 
         btnLoadPackagingFromExcel.Location = New Point(811, 438)
         btnLoadPackagingFromExcel.Name = "btnLoadPackagingFromExcel"
-        btnLoadPackagingFromExcel.Size = New Size(222, 29)
+        btnLoadPackagingFromExcel.Size = New Size(222, 35)
         btnLoadPackagingFromExcel.TabIndex = 18
         btnLoadPackagingFromExcel.Text = "Load Packaging From Excel"
         btnLoadPackagingFromExcel.UseVisualStyleBackColor = True
