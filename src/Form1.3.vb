@@ -91,6 +91,8 @@ Partial Public Class Form1
         EnsureFixedBlocks()
 
         ' The P&L is recalculated from the default volume of the new ProcessProps.
+        showProcessName.Text = processProps.ProcessName
+        showProductName.Text = processProps.ProdName
         showVolume.Value = processProps.AnnualVolume
         CalculateMassBalanceAndPnL(processProps.AnnualVolume)
         UpdateFinanceGrid(processProps.AnnualVolume)

@@ -159,6 +159,13 @@ Public Class MainWindowTests
         File.Delete(path)
         Ui.Run(Sub()
                    Dim f = ProjectWithCosts()
+                   Ui.Answer(Of frmProcessProps)(Sub(d)
+                                                     d.txtProcessName.Text = "Smoothie line"
+                                                     d.txtProductName.Text = "Berry powder"
+                                                     d.btnOK.PerformClick()
+                                                 End Sub)
+                   AnswerMessageBox()
+                   f.ToolStripProcess.PerformClick()
                    AnswerFileDialog(path)
                    AnswerMessageBox()
                    f.SaveAsToolStripMenuItem.PerformClick()
@@ -174,6 +181,7 @@ Public Class MainWindowTests
                    Assert.Empty(f.productProps.ProductLines)
                    ' The main window shows the new project, which has no file yet: Save asks for one.
                    Assert.Equal((0.0, 100D), (PnLValue(f, "Revenue"), f.showVolume.Value))
+                   Assert.Equal(("Process 1", "Product 1"), (f.showProcessName.Text, f.showProductName.Text))
                    Assert.DoesNotContain(path, f.Text)
                    Dim newPath = IO.Path.ChangeExtension(path, ".new.json")
                    AnswerFileDialog(newPath)
@@ -187,6 +195,7 @@ Public Class MainWindowTests
                    Assert.Equal({"Ingredients", "Centrifuging", "Products"}, Operations(f))
                    Assert.Equal("RPM = 6000", DirectCast(f.blocks(1).Tag, UnitProps).FreeText)
                    Assert.Equal(200D, f.showVolume.Value)
+                   Assert.Equal(("Smoothie line", "Berry powder"), (f.showProcessName.Text, f.showProductName.Text))
                    Assert.Equal(400000, PnLValue(f, "Revenue"))
                End Sub)
         File.Delete(path)
