@@ -36,7 +36,8 @@ Public Class frmIngredients
     IngredientsGrid.AllowUserToAddRows = True
     IngredientsGrid.AllowUserToDeleteRows = True
     ' Mono's new-row line loses what is typed (see AddLineOnNewRowEntry).
-    If Type.GetType("Mono.Runtime") IsNot Nothing Then AddLineOnNewRowEntry(IngredientsGrid, bs)
+    ' Mono parses "$4,000.00" back when a cell is left untouched (see EditStoredValue).
+    If Type.GetType("Mono.Runtime") IsNot Nothing Then AddLineOnNewRowEntry(IngredientsGrid, bs) : EditStoredValue(IngredientsGrid)
 
     IngredientsGrid.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
 
@@ -70,11 +71,13 @@ Public Class frmIngredients
   ''' <summary>
   ''' Mono only. Removes lines from the list a grid is bound to, as Mono's Rows.Remove leaves them
   ''' there. The grid is refreshed once all are gone: while each goes, Mono moves its current cell
-  ''' through the other lines, and an edit begun there is written to the wrong line.
+  ''' through the other lines, and an edit begun there is written to the wrong line. An edit still
+  ''' pending (a value the grid refused) is cancelled first, or moving the current cell throws.
   ''' </summary>
   Friend Shared Sub RemoveLines(grid As DataGridView, lines As IEnumerable(Of Object))
     Dim bs = DirectCast(grid.DataSource, BindingSource)
     Dim items = lines.ToList()
+    grid.CancelEdit()
     grid.CurrentCell = Nothing
     bs.RaiseListChangedEvents = False
     For Each item In items

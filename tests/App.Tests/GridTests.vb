@@ -164,6 +164,24 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub IngredientsOkAfterAnInvalidCostStoresTheLineWithoutIt()
+        Ui.Run(Sub()
+                   Dim f = StartMain()
+                   f.ingredientProps.IngredientLine = New List(Of IngredientLine)
+                   Dim warnings As New List(Of List(Of String))
+                   Answer(Of frmIngredients)(Sub(d)
+                                                 For i = 1 To 5 : warnings.Add(AnswerMessageBox()) : Next
+                                                 TypeLine(d.IngredientsGrid, "Oat base", "ING", "100", "abc")
+                                                 d.btnOK.PerformClick()
+                                             End Sub)
+                   Invoke(f, "Block_Click", f.blocks(0), EventArgs.Empty)
+                   Assert.Contains("Invalid Input: Please enter a valid numeric value.", warnings.SelectMany(Function(w) w))
+                   Dim line = f.ingredientProps.IngredientLine.Single()
+                   Assert.Equal(("Oat base", "ING", 100.0, 0.0), (line.IngredientName, line.IngredientNumber, line.IngredientPercent, line.IngredientCost))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IngredientsImportFromExcelAddsLines()
         Ui.Run(Sub()
                    Dim f = StartMain()
