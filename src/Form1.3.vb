@@ -189,12 +189,12 @@ Partial Public Class Form1
                 ' --- Update UI controls ---
                 showProcessName.Text = processProps.ProcessName
                 showProductName.Text = processProps.ProdName
-                ' NumericUpDown throws if the value is outside its Minimum..Maximum range. The
-                ' Catch below then reports it after the canvas has already been rebuilt.
-                showVolume.Value = processProps.AnnualVolume
                 ' The path is set before the title is built, because the title shows it.
                 currentFilePath = ofd.FileName
                 Me.Text = $"TEA Navigator v{Application.ProductVersion} - Block Diagram | Finance | TEA Modeling - License for: {LicenseUserName}  {currentFilePath}"
+                ' NumericUpDown throws if the value is outside its Minimum..Maximum range. The
+                ' Catch below then reports it; the loaded project already has its own path.
+                showVolume.Value = processProps.AnnualVolume
 
             Catch ex As Exception
                 MessageBox.Show("Error opening file: " & ex.Message, "Open", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -206,13 +206,13 @@ Partial Public Class Form1
         SaveProject()
     End Sub
 
-    Private Sub SaveProject()
+    Private Function SaveProject() As Boolean
         ' With no current path, the save goes through the Save As dialog. A cancelled dialog
-        ' writes nothing.
+        ' writes nothing and leaves the path empty.
         If String.IsNullOrWhiteSpace(currentFilePath) Then
             ' No path yet, so behave like Save As
             MenuSaveAs_Click()
-            Return
+            Return Not String.IsNullOrWhiteSpace(currentFilePath)
         End If
 
         Try
@@ -234,10 +234,12 @@ Partial Public Class Form1
             Dim json As String = JsonConvert.SerializeObject(project, settings)
             System.IO.File.WriteAllText(currentFilePath, json)
             ToolStriplblStatus.Text = "File saved."
+            Return True
         Catch ex As Exception
             MessageBox.Show("Error saving file: " & ex.Message, "Save Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
-    End Sub
+    End Function
 
     Private Sub MenuSaveAs_Click() Handles SaveAsToolStripMenuItem.Click, ToolStripSaveAs.Click
         Using sfd As New SaveFileDialog() With {
@@ -415,11 +417,9 @@ Partial Public Class Form1
 
     Private Function ConfirmExit() As Boolean
         Dim result = MessageBox.Show("Save your changes before exit?", "Confirm Exit", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
-        ' Exit goes ahead once the save call returns, whether or not a file was written. A
-        ' cancelled Save As still exits.
+        ' Exit goes ahead only once the file is written; a cancelled or failed save keeps the window.
         If result = DialogResult.Yes Then
-            MenuSave_Click()
-            Return True
+            Return SaveProject()
         ElseIf result = DialogResult.No Then
             Return True
         Else

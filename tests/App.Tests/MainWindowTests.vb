@@ -197,6 +197,18 @@ Public Class MainWindowTests
                    Assert.Equal(200D, f.showVolume.Value)
                    Assert.Equal(("Smoothie line", "Berry powder"), (f.showProcessName.Text, f.showProductName.Text))
                    Assert.Equal(400000, PnLValue(f, "Revenue"))
+
+                   ' A project whose volume lies outside the volume box's range opens under its own
+                   ' path, so Save writes there and leaves the previous file as it was.
+                   Dim outside = IO.Path.ChangeExtension(path, ".outside.json")
+                   File.WriteAllText(outside, Text.RegularExpressions.Regex.Replace(File.ReadAllText(path), """AnnualVolume"": [0-9.]+", """AnnualVolume"": 5.0"))
+                   Dim before = File.ReadAllText(path)
+                   AnswerFileDialog(outside)
+                   AnswerMessageBox()
+                   f.OpenToolStripMenuItem.PerformClick()
+                   f.ToolStripSave.PerformClick()
+                   Assert.Equal(before, File.ReadAllText(path))
+                   File.Delete(outside)
                End Sub)
         File.Delete(path)
     End Sub
@@ -269,6 +281,13 @@ Public Class MainWindowTests
                    AnswerMessageBox(DialogResult.No)
                    Invoke(f, "Form1_FormClosing", f, closing)
                    Assert.False(closing.Cancel)
+
+                   ' Yes, then a cancelled Save As, keeps the window.
+                   closing = New FormClosingEventArgs(CloseReason.UserClosing, False)
+                   AnswerMessageBox(DialogResult.Yes)
+                   Ui.Answer(Of Form)(Sub(d) d.CancelButton.PerformClick(), "DialogForm")
+                   Invoke(f, "Form1_FormClosing", f, closing)
+                   Assert.True(closing.Cancel)
                End Sub)
     End Sub
 
