@@ -94,6 +94,8 @@ Partial Public Class Form1
             Dim rectToHoldStringabc As New RectangleF(rect.X + 4, rect.Y + 28, rect.Width - 8, 18)
             g.DrawString($" {ranked(i).IngredientPercent:0.0}%", fontNormal, Brushes.Black, rectToHoldStringabc, New StringFormat With {.Alignment = StringAlignment.Near})
             g.DrawString($"{tons:0,0}t", fontNormal, Brushes.Black, rectToHoldStringabc, New StringFormat With {.Alignment = StringAlignment.Far})
+            fontName.Dispose()
+            fontNormal.Dispose()
         Next
     End Sub
 
@@ -229,6 +231,10 @@ Partial Public Class Form1
                 g.DrawString(rightValue, font2, brush, rectRight, rightFormat)
             End If
         End If
+        font1.Dispose()
+        font2.Dispose()
+        brush.Dispose()
+        format.Dispose()
     End Sub
 
     ' Helper to get value for a given property name from unit block class UnitProp
@@ -292,6 +298,8 @@ Partial Public Class Form1
             ' combined branch above has no such fallback.
             If propInfo IsNot Nothing Then
                 Dim value As String = CStr(propInfo.GetValue(uprops))
+                ' Cost is shown in thousands, as in combined lines.
+                If pname = "EquipmentMaintenance" Or pname = "EquipmentCost" Then value = Math.Round(propInfo.GetValue(uprops) / 1000, 0)
                 If propMap.ContainsKey(pname) Then
                     Dim mapping = propMap(pname)
                     value = $"{mapping.Symbol}{value}{mapping.Unit}"
@@ -393,6 +401,8 @@ Partial Public Class Form1
             ' The match is on the display label, so renaming that label stops the image from
             ' reloading. A missing file falls back to the icon for the unit operation.
             If e.ChangedItem.Label = "Path to Block Image" Then
+                ' An image loaded from a file is released; cached icons are shared by other blocks.
+                If selectedBlock.Image IsNot Nothing AndAlso Not iconCache.ContainsValue(selectedBlock.Image) Then selectedBlock.Image.Dispose()
                 If System.IO.File.Exists(unit.ImagePath) Then
                     selectedBlock.Image = Image.FromFile(unit.ImagePath)
                 Else

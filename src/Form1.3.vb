@@ -125,81 +125,87 @@ Partial Public Class Form1
     End Sub
 
     Private Sub OpenFile()
-        Dim ofd As New OpenFileDialog() With {
-            .Filter = "JSON Files (*.json)|*.json|All Files (*.*)|*.*",
-            .Title = "Open Project File"
-        }
-        If ofd.ShowDialog() = DialogResult.OK Then
-            Try
-                Dim json = System.IO.File.ReadAllText(ofd.FileName)
-                Dim project = JsonConvert.DeserializeObject(Of ProjectFile)(json)
+        Using ofd As New OpenFileDialog() With {
+                .Filter = "JSON Files (*.json)|*.json|All Files (*.*)|*.*",
+                .Title = "Open Project File"
+            }
+            If ofd.ShowDialog() = DialogResult.OK Then
+                Try
+                    Dim json = System.IO.File.ReadAllText(ofd.FileName)
+                    Dim project = JsonConvert.DeserializeObject(Of ProjectFile)(json)
 
-                ' Basic validation
-                If project Is Nothing OrElse project.Blocks Is Nothing OrElse project.Blocks.Count = 0 Then
-                    MessageBox.Show("No valid project data found.", "Open", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                    Exit Sub
-                End If
-
-                ' --- Load data into globals ---
-                processProps = If(project.Process, New ProcessProps()) ' protect against null
-                ingredientProps = If(project.Ingredients, New IngredientProps())
-                packagingProps = If(project.Packaging, New PackagingProps())
-                productProps = If(project.ProductMatrix, New ProductProps())
-                equipmentAltProps = If(project.EquipmentAlts, New EquipmentAltProps())
-
-                ' --- Clear and rebuild the canvas/blocks ---
-                pnlDiagramCanvas.Controls.Clear()
-                blocks.Clear()
-                For Each unitProp In project.Blocks
-                    Dim pic As New PictureBox() With {
-                        .Size = New Drawing.Size(BlockWidth, TopMargin),
-                        .BackColor = Color.LightBlue,
-                        .BorderStyle = BorderStyle.FixedSingle,
-                        .SizeMode = PictureBoxSizeMode.Normal,
-                        .Cursor = Cursors.Hand,
-                        .Image = LoadIcon(unitProp.Operation),
-                        .Tag = unitProp
-                    }
-                    ' Always set unique size for Ingredients/Products
-                    If unitProp.Name = IngredientsOperation Or unitProp.Name = ProductsOperation Then
-                        pic.Size = New Drawing.Size(BlockWidth, BlockWidth - 40)
+                    ' Basic validation
+                    If project Is Nothing OrElse project.Blocks Is Nothing OrElse project.Blocks.Count = 0 Then
+                        MessageBox.Show("No valid project data found.", "Open", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        Exit Sub
                     End If
 
-                    ' An image file that still exists at the saved path replaces the icon set in
-                    ' the initializer. Otherwise the icon for the operation is used.
-                    If Not String.IsNullOrEmpty(unitProp.ImagePath) AndAlso System.IO.File.Exists(unitProp.ImagePath) Then
-                        pic.Image = Drawing.Image.FromFile(unitProp.ImagePath)
-                    Else
-                        pic.Image = LoadIcon(unitProp.Operation)
-                    End If
+                    ' --- Load data into globals ---
+                    processProps = If(project.Process, New ProcessProps()) ' protect against null
+                    ingredientProps = If(project.Ingredients, New IngredientProps())
+                    packagingProps = If(project.Packaging, New PackagingProps())
+                    productProps = If(project.ProductMatrix, New ProductProps())
+                    equipmentAltProps = If(project.EquipmentAlts, New EquipmentAltProps())
 
-                    AddHandler pic.Click, AddressOf Block_Click
-                    AddHandler pic.Paint, AddressOf Block_Paint
+                    ' --- Clear and rebuild the canvas/blocks ---
+                    ' The old blocks and their file images are released; cached icons are shared.
+                    For Each b In blocks
+                        If b.Image IsNot Nothing AndAlso Not iconCache.ContainsValue(b.Image) Then b.Image.Dispose()
+                        b.Dispose()
+                    Next
+                    pnlDiagramCanvas.Controls.Clear()
+                    blocks.Clear()
+                    For Each unitProp In project.Blocks
+                        Dim pic As New PictureBox() With {
+                            .Size = New Drawing.Size(BlockWidth, TopMargin),
+                            .BackColor = Color.LightBlue,
+                            .BorderStyle = BorderStyle.FixedSingle,
+                            .SizeMode = PictureBoxSizeMode.Normal,
+                            .Cursor = Cursors.Hand,
+                            .Image = LoadIcon(unitProp.Operation),
+                            .Tag = unitProp
+                        }
+                        ' Always set unique size for Ingredients/Products
+                        If unitProp.Operation = IngredientsOperation Or unitProp.Operation = ProductsOperation Then
+                            pic.Size = New Drawing.Size(BlockWidth, BlockWidth - 40)
+                        End If
 
-                    pnlDiagramCanvas.Controls.Add(pic)
-                    blocks.Add(pic)
-                Next
+                        ' An image file that still exists at the saved path replaces the icon set in
+                        ' the initializer. Otherwise the icon for the operation is used.
+                        If Not String.IsNullOrEmpty(unitProp.ImagePath) AndAlso System.IO.File.Exists(unitProp.ImagePath) Then
+                            pic.Image = Drawing.Image.FromFile(unitProp.ImagePath)
+                        Else
+                            pic.Image = LoadIcon(unitProp.Operation)
+                        End If
 
-                ' --- Redraw arrows, update steps, etc ---
-                RepositionBlocks()
-                UpdateUnitSteps()
-                EnsureCanvasMinSize()
-                pnlDiagramCanvas.Invalidate()
+                        AddHandler pic.Click, AddressOf Block_Click
+                        AddHandler pic.Paint, AddressOf Block_Paint
 
-                ' --- Update UI controls ---
-                showProcessName.Text = processProps.ProcessName
-                showProductName.Text = processProps.ProdName
-                ' The path is set before the title is built, because the title shows it.
-                currentFilePath = ofd.FileName
-                Me.Text = $"TEA Navigator v{Application.ProductVersion} - Block Diagram | Finance | TEA Modeling - License for: {LicenseUserName}  {currentFilePath}"
-                ' NumericUpDown throws if the value is outside its Minimum..Maximum range. The
-                ' Catch below then reports it; the loaded project already has its own path.
-                showVolume.Value = processProps.AnnualVolume
+                        pnlDiagramCanvas.Controls.Add(pic)
+                        blocks.Add(pic)
+                    Next
 
-            Catch ex As Exception
-                MessageBox.Show("Error opening file: " & ex.Message, "Open", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            End Try
-        End If
+                    ' --- Redraw arrows, update steps, etc ---
+                    RepositionBlocks()
+                    UpdateUnitSteps()
+                    EnsureCanvasMinSize()
+                    pnlDiagramCanvas.Invalidate()
+
+                    ' --- Update UI controls ---
+                    showProcessName.Text = processProps.ProcessName
+                    showProductName.Text = processProps.ProdName
+                    ' The path is set before the title is built, because the title shows it.
+                    currentFilePath = ofd.FileName
+                    Me.Text = $"TEA Navigator v{Application.ProductVersion} - Block Diagram | Finance | TEA Modeling - License for: {LicenseUserName}  {currentFilePath}"
+                    ' NumericUpDown throws if the value is outside its Minimum..Maximum range. The
+                    ' Catch below then reports it; the loaded project already has its own path.
+                    showVolume.Value = processProps.AnnualVolume
+
+                Catch ex As Exception
+                    MessageBox.Show("Error opening file: " & ex.Message, "Open", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
+            End If
+        End Using
     End Sub
 
     Private Sub MenuSave_Click() Handles SaveToolStripMenuItem.Click, ToolStripSave.Click

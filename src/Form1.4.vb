@@ -68,9 +68,9 @@ Partial Public Class Form1
         Dim selectedIndex As Integer = If(hasSelection, blocks.IndexOf(selectedBlock), -1)
         ' The first and last blocks are fixed ends. Middle blocks can only be deleted or moved
         ' within positions 1 to Count-2, so Down stops at Count-2 and Up stops at 1.
-        Dim enableDelete As Boolean = Not ((selectedIndex = 0) Or (selectedIndex = blocks.Count - 1))
-        Dim enableDown As Boolean = Not ((selectedIndex = 0) Or (selectedIndex = (blocks.Count - 1)) Or (selectedIndex = blocks.Count - 2))
-        Dim enableUp As Boolean = Not ((selectedIndex = 0) Or (selectedIndex = 1) Or (selectedIndex = blocks.Count - 1))
+        Dim enableDelete As Boolean = selectedIndex >= 0 AndAlso Not ((selectedIndex = 0) Or (selectedIndex = blocks.Count - 1))
+        Dim enableDown As Boolean = selectedIndex >= 0 AndAlso Not ((selectedIndex = 0) Or (selectedIndex = (blocks.Count - 1)) Or (selectedIndex = blocks.Count - 2))
+        Dim enableUp As Boolean = selectedIndex >= 0 AndAlso Not ((selectedIndex = 0) Or (selectedIndex = 1) Or (selectedIndex = blocks.Count - 1))
         ToolStripUp.Enabled = enableUp
         ToolStripDown.Enabled = enableDown
         ToolStripDelete.Enabled = enableDelete

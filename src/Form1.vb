@@ -147,6 +147,10 @@ Partial Public Class Form1
 
     Private Sub LoadUnitOperationTiles()
 
+        ' The old tiles are released; their icons stay in iconCache.
+        For Each tile In flpFood.Controls.Cast(Of Control)().Concat(flpChemical.Controls.Cast(Of Control)()).Concat(flpPharma.Controls.Cast(Of Control)()).ToList()
+            tile.Dispose()
+        Next
         flpFood.Controls.Clear()
         flpChemical.Controls.Clear()
         flpPharma.Controls.Clear()
@@ -282,8 +286,9 @@ Partial Public Class Form1
             If resObj IsNot Nothing Then
                 Dim img = CType(resObj, Image)
                 ' The cached icon is a copy, independent of the object the resource manager
-                ' returned.
+                ' returned, which is released.
                 iconCache(unitOperation) = CType(img.Clone(), Image)
+                img.Dispose()
                 Return iconCache(unitOperation)
             End If
         Catch ex As Exception
@@ -299,10 +304,11 @@ Partial Public Class Form1
             Using stream = asm.GetManifestResourceStream(resourceName)
                 If stream IsNot Nothing Then
                     ' GDI+ needs the source stream for the image's whole lifetime, and the stream
-                    ' closes at End Using. The cached clone is what keeps the icon usable
-                    ' afterwards.
+                    ' closes at End Using. The cached bitmap holds its own copy of the pixels, so
+                    ' it stays usable afterwards.
                     Dim img = Image.FromStream(stream)
-                    iconCache(unitOperation) = CType(img.Clone(), Image)
+                    iconCache(unitOperation) = New Bitmap(img)
+                    img.Dispose()
                     Return iconCache(unitOperation)
                 End If
             End Using
@@ -469,7 +475,7 @@ Partial Public Class Form1
                     Dim item = outTexts(j)
                     ' This uses the same centring as the ingredient labels: 10 px up per label, 16
                     ' px per line.
-                    g.DrawString(item.Item1, New Font("Arial", 8), item.Item2, x2 - VerticalSpacing, blockCenterY - outTexts.Count * 10 + j * 16)
+                    g.DrawString(item.Item1, labelFontNormal, item.Item2, x2 - VerticalSpacing, blockCenterY - outTexts.Count * 10 + j * 16)
                 Next
             End If
         Next
@@ -492,6 +498,10 @@ Partial Public Class Form1
             DrawProductsSummary(e.Graphics, productProps.ProductLines, xOut, yOut)
         End If
 
+        arrowPen.Dispose()
+        cap.Dispose()
+        labelFont.Dispose()
+        labelFontNormal.Dispose()
     End Sub
 
     Private Function FormatArrowLabel(name As String, percent As Double, tons As Double, arrowOption As String) As String
@@ -569,6 +579,9 @@ Partial Public Class Form1
 
             g.DrawString(sortedProducts(i).ProductName, labelFont, Brushes.Black, New RectangleF(rect.X, rect.Y + 5, rect.Width, 20), format)
             g.DrawString($"{sortedProducts(i).Percent:0.0}%    " & $"{tonnes:0,0} t", detailFont, Brushes.Black, New RectangleF(rect.X, rect.Y + 28, rect.Width, 18), format)
+            format.Dispose()
+            labelFont.Dispose()
+            detailFont.Dispose()
         Next
     End Sub
 

@@ -254,6 +254,10 @@ Public Class MainWindowTests
                    f.ToolStripBFDDesigner.PerformClick()
                    Assert.Equal("Ton", props.BlockArrowText)
                    Assert.Equal("Labor Crew", props.BlockLeftText)
+
+                   ' Cost is shown in thousands on its own line as on the combined one.
+                   Dim unit As New UnitProps("Mixing", 1) With {.EquipmentCost = 125400}
+                   Assert.EndsWith("$125k", CStr(Invoke(f, "GetUnitPropValue", "Equipment Cost", unit)))
                End Sub)
     End Sub
 
