@@ -44,6 +44,7 @@ Module OfficeConnection
             If panel IsNot Nothing Then images.Add(CaptureControlAsPng(panel, "panel"))
         Catch ex As Exception
             MessageBox.Show("Failed to capture images: " & ex.Message, "Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            CleanupTempFiles(images)
             Return
         End Try
 
@@ -126,6 +127,8 @@ Module OfficeConnection
             ' SaveWithDocument = -1 (msoTrue). The picture is embedded rather than linked, which
             ' is what allows the temp PNGs to be deleted afterwards.
             MessageBox.Show("Exported to PowerPoint.", "Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As Exception
+            MessageBox.Show("Export failed: " & ex.Message, "Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
 
             ' Errors here are swallowed, including when ppt was never created, so that
@@ -236,8 +239,9 @@ Module OfficeConnection
             End If
 
             ' An empty header gets the DataTable default column name. Two columns with the same
-            ' header text make Add throw, and the caller reports that as "Export failed".
-            dt.Columns.Add(col.HeaderText, t)
+            ' header text make Add throw, and the caller reports that as "Export failed". A Decimal
+            ' column is added as Object, so a value that doesn't parse can still be kept as text.
+            dt.Columns.Add(col.HeaderText, If(t Is GetType(Decimal), GetType(Object), t))
             colTypes.Add(t)
         Next
 
@@ -430,8 +434,15 @@ Module OfficeConnection
                     Dim pointcount As Integer = winChart.Series(0).Points.Count
 
                     For pointIdx As Integer = 0 To pointcount - 1
-                        ws.Cell(pointIdx + 2, 1).Value = winChart.Series(0).Points(pointIdx).XValue
+                        ' A point with a category label (text X values) exports its label.
+                        If String.IsNullOrEmpty(winChart.Series(0).Points(pointIdx).AxisLabel) Then
+                            ws.Cell(pointIdx + 2, 1).Value = winChart.Series(0).Points(pointIdx).XValue
+                        Else
+                            ws.Cell(pointIdx + 2, 1).Value = winChart.Series(0).Points(pointIdx).AxisLabel
+                        End If
                         For seriesIdx As Integer = 0 To winChart.Series.Count - 1
+                            ' A series with fewer points than the first leaves its cell empty.
+                            If pointIdx >= winChart.Series(seriesIdx).Points.Count Then Continue For
                             ws.Cell(pointIdx + 2, seriesIdx + 2).Value = winChart.Series(seriesIdx).Points(pointIdx).YValues(0) ' chart controls always have YValues(0)
                         Next
                     Next

@@ -20,7 +20,7 @@ Public Class ExportTests
     <Fact>
     Public Sub PowerPointExportWritesPnLAndDiagramSlides()
         Dim target = TempFile(".pptx")
-        Dim columnsWidth As Integer, block As Rectangle
+        Dim columnsWidth As Integer, block As Rectangle, failed As List(Of String) = Nothing
         Ui.Run(Sub()
                    Dim f = StartMain()
                    AddOperation(f, "Mixing")
@@ -29,7 +29,12 @@ Public Class ExportTests
                    Ui.AnswerFileDialog(target)
                    Ui.AnswerMessageBox()
                    f.CopyBlockFlowDiagramToolStripMenuItem.PerformClick()
+                   ' A presentation that cannot be written (no such folder) is reported.
+                   Ui.AnswerFileDialog(Path.Combine(TempFile(""), "PnL.pptx"))
+                   failed = Ui.AnswerMessageBox()
+                   f.CopyBlockFlowDiagramToolStripMenuItem.PerformClick()
                End Sub)
+        Assert.StartsWith("Export: Export failed: ", failed.Single())
         Using zip As New ZipArchive(File.OpenRead(target))
             Assert.Equal({"slide1.png", "slide2.png"}, zip.Entries.Select(Function(e) e.FullName).ToArray())
             ' The P&L slide holds both columns; the diagram slide holds the block, light blue, where it stands.
@@ -61,7 +66,7 @@ Public Class ExportTests
     <Fact>
     Public Sub UnitOperationsExcelExportWritesChartSeriesAsColumns()
         Dim gridFile = TempFile(".xlsx"), chartFile = TempFile(".xlsx")
-        Dim names As String() = Nothing, values As Double() = Nothing
+        Dim names As String() = Nothing, values As Double() = Nothing, labels As String() = Nothing
         Ui.Run(Sub()
                    Dim f = StartMain()
                    AddOperation(f, "Mixing")
@@ -73,6 +78,7 @@ Public Class ExportTests
                    Ui.Answer(Of frmAnalyzeBlocks)(Sub(w)
                                                       names = w.BlocksChart.Series.Cast(Of DataVisualization.Charting.Series)().Select(Function(s) s.Name).ToArray()
                                                       values = w.BlocksChart.Series(0).Points.Select(Function(p) p.YValues(0)).ToArray()
+                                                      labels = w.BlocksChart.Series(0).Points.Select(Function(p) p.AxisLabel).ToArray()
                                                       SaveAs(gridFile, Sub() Ui.AnswerFileDialog(chartFile))
                                                       w.ToolStripExcelExport.PerformClick()
                                                       w.Close()
@@ -85,6 +91,41 @@ Public Class ExportTests
             Dim ws = wb.Worksheet(1)
             Assert.Equal(names, Enumerable.Range(2, names.Length).Select(Function(c) ws.Cell(1, c).GetString()).ToArray())
             Assert.Equal(values, Enumerable.Range(2, values.Length).Select(Function(r) ws.Cell(r, 2).GetDouble()).ToArray())
+            ' The bars' categories, not their index numbers.
+            Assert.Equal(labels, Enumerable.Range(2, labels.Length).Select(Function(r) ws.Cell(r, 1).GetString()).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExcelExportsKeepATextPriceAndASeriesWithFewerPoints()
+        Dim gridFile = TempFile(".xlsx"), chartFile = TempFile(".xlsx")
+        Dim shown As New List(Of String)
+        Ui.Run(Sub()
+                   Dim g As New DataGridView()
+                   g.Columns.Add("Item", "Item") : g.Columns.Add("Price", "Price")
+                   g.Rows.Add("Box", "1.50") : g.Rows.Add("Lid", "n/a")
+                   Dim c As New DataVisualization.Charting.Chart()
+                   c.ChartAreas.Add(New DataVisualization.Charting.ChartArea("Main"))
+                   c.Series.Add(New DataVisualization.Charting.Series("Plan")) : c.Series.Add(New DataVisualization.Charting.Series("Actual"))
+                   c.Series(0).Points.AddXY(1, 10) : c.Series(0).Points.AddXY(2, 20) : c.Series(1).Points.AddXY(1, 12)
+                   ' A failed export shows its error in a message box.
+                   Dim grid = Ui.AnswerMessageBox()
+                   Ui.AnswerFileDialog(gridFile)
+                   OfficeConnection.ExportGridClosedXml(g, "Prices")
+                   Dim chart = Ui.AnswerMessageBox()
+                   Ui.AnswerFileDialog(chartFile)
+                   OfficeConnection.ExportChartToExcelClosedXml(c, "Plan")
+                   shown.AddRange(grid.Concat(chart))
+               End Sub)
+        Assert.Empty(shown)
+        Using wb As New XLWorkbook(gridFile)
+            Dim ws = wb.Worksheet(1)
+            Assert.Equal((1.5, "n/a"), (ws.Cell(2, 2).GetDouble(), ws.Cell(3, 2).GetString()))
+        End Using
+        Using wb As New XLWorkbook(chartFile)
+            Dim ws = wb.Worksheet(1)
+            Assert.Equal(20.0, ws.Cell(3, 2).GetDouble())
+            Assert.True(ws.Cell(3, 3).IsEmpty())
         End Using
     End Sub
 
