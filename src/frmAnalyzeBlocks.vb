@@ -23,7 +23,11 @@ Public Class frmAnalyzeBlocks
         End If
     End Sub
     Private Sub PopulateBlockGrid()
-        ' Clearing first matters because this runs again on every header-row click.
+        ' Clearing first matters because this runs again on every header-row click. The bold fonts
+        ' of the heading rows go with them.
+        For Each r As DataGridViewRow In dgvBlockInfo.Rows
+            If r.DefaultCellStyle.Font IsNot Nothing Then r.DefaultCellStyle.Font.Dispose()
+        Next
         dgvBlockInfo.Rows.Clear()
         ' Add header
         dgvBlockInfo.Rows.Add({"All Expenses by Unit Operation:"})
@@ -214,12 +218,12 @@ Public Class frmAnalyzeBlocks
 
         Dim chartArea As New ChartArea("Main")
         With chartArea
-            .AxisX.Title = "Amount ($)"
-            .AxisY.Title = "Category"
-            .AxisX.LabelStyle.Format = "C0"
-            .AxisY.Interval = 1
-            .AxisX.MajorGrid.LineColor = Color.LightGray
-            .AxisY.MajorGrid.Enabled = False
+            .AxisY.Title = "Amount ($)"
+            .AxisX.Title = "Category"
+            .AxisY.LabelStyle.Format = "C0"
+            .AxisX.Interval = 1
+            .AxisY.MajorGrid.LineColor = Color.LightGray
+            .AxisX.MajorGrid.Enabled = False
         End With
         BlocksChart.ChartAreas.Add(chartArea)
 

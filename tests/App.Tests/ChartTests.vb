@@ -46,13 +46,19 @@ Public Class ChartTests
     Public Sub UnitOperationsAnalysisChartsOneBarPerBlock()
         Ui.Run(Sub()
                    Dim f = StartProjectWithCosts()
-                   Dim labels As String() = Nothing
+                   Dim labels As String() = Nothing, axes As String() = Nothing
                    Ui.Answer(Of frmAnalyzeBlocks)(Sub(w)
                                                       labels = BlockLabels(w.BlocksChart.Series(0))
+                                                      ' A block's heading row charts its categories as bars: categories one by one, amounts in dollars.
+                                                      Dim row = w.dgvBlockInfo.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value).StartsWith("Block"))
+                                                      Invoke(w.dgvBlockInfo, "OnCellClick", New DataGridViewCellEventArgs(0, row.Index))
+                                                      Dim area = w.BlocksChart.ChartAreas(0)
+                                                      axes = {area.AxisX.Title, CStr(area.AxisX.Interval), area.AxisY.Title, area.AxisY.LabelStyle.Format}
                                                       w.Close()
                                                   End Sub)
                    f.ToolStripUnits.PerformClick()
                    Assert.Equal({"Block 2 (Mixing)", "Block 3 (Drying)"}, labels.OrderBy(Function(l) l).ToArray())
+                   Assert.Equal({"Category", "1", "Amount ($)", "C0"}, axes)
                End Sub)
     End Sub
 
