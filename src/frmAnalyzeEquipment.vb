@@ -18,6 +18,11 @@ Public Class frmAnalyzeEquipment
     ''' cboBlocks.
     ''' </summary>
     Dim CurrentBlock As Integer = 0
+    ''' <summary>
+    ''' The Alt 1 textbox texts of each block left before Save and Close (after a swap or an edit),
+    ''' keyed by block number, so that they are shown again and saved with the rest.
+    ''' </summary>
+    Dim Alt1Texts As New Dictionary(Of Integer, String())
 
     Private Sub frmAnalyzeEquipment_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -184,11 +189,13 @@ Public Class frmAnalyzeEquipment
     End Sub
 
     Private Sub cboBlocks_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboBlocks.SelectedIndexChanged
-        ' This saves the previous block's Alt 2–4 textboxes before CurrentBlock is reassigned
-        ' below, because SaveAlternativeData keys its rows on CurrentBlock. Listed blocks start at
-        ' number 2, so values of 0 or 1 mean nothing has been selected yet.
+        ' This saves the previous block's Alt 2–4 textboxes, and keeps its Alt 1 texts, before
+        ' CurrentBlock is reassigned below, because SaveAlternativeData keys its rows on
+        ' CurrentBlock. Listed blocks start at number 2, so values of 0 or 1 mean nothing has been
+        ' selected yet.
         If CurrentBlock > 1 Then
             SaveAlternativeData()  ' Save textboxes into dgvEquipmentAlternatives
+            Alt1Texts(CurrentBlock) = GetAltGroup(1).Select(Function(tb) tb.Text).ToArray()
         End If
 
         ' Extract the block number safely
@@ -225,8 +232,14 @@ Public Class frmAnalyzeEquipment
             txtLabor1.Text = blockProps.LaborCrew.ToString("N1")
             txtEnergy1.Text = blockProps.EquipmentEnergy.ToString("N1")
             txtFootprint1.Text = blockProps.EquipmentFootprint.ToString("N1")
-            ' Alt 1 always comes from the block's own properties, never from the grid.
+            ' Alt 1 always comes from the block's own properties, never from the grid, unless the
+            ' block was left earlier with Alt 1 texts not yet saved.
             txtCapacity1.Text = blockProps.EquipmentThroughput
+            If Alt1Texts.ContainsKey(CurrentBlock) Then
+                For j = 0 To Alt1Texts(CurrentBlock).Length - 1
+                    GetAltGroup(1)(j).Text = Alt1Texts(CurrentBlock)(j)
+                Next
+            End If
 
             ' Clear Alt 2–4 fields
             Dim alt2to4 As New List(Of TextBox())
@@ -277,7 +290,7 @@ Public Class frmAnalyzeEquipment
 
             ' Missing files are skipped, and UploadImage swallows load errors, so one bad path
             ' doesn't stop the block from loading.
-            UploadImage(blockProps.ImagePath, pcbEquip1)
+            UploadImage(txtImage1.Text, pcbEquip1)
             UploadImage(txtImage2.Text, pcbEquip2)
             UploadImage(txtImage3.Text, pcbEquip3)
             UploadImage(txtImage4.Text, pcbEquip4)
@@ -371,6 +384,7 @@ Public Class frmAnalyzeEquipment
                 ' The path goes into the Image textbox, which SaveAlternativeData stores for Alt
                 ' 2–4.
                 txt.Text = ofd.FileName  ' Store the file path in the textbox
+                If pcb.Image IsNot Nothing Then pcb.Image.Dispose()
                 pcb.Image = Image.FromFile(ofd.FileName)
                 pcb.SizeMode = PictureBoxSizeMode.Zoom
             End If
@@ -391,6 +405,8 @@ Public Class frmAnalyzeEquipment
 
     Private Sub TryLoadImage(ByVal txt As TextBox, ByVal pcb As PictureBox)
         Dim imagePath As String = txt.Text.Trim()
+        ' The picture shown is released first, so its file is not left open.
+        If pcb.Image IsNot Nothing Then pcb.Image.Dispose()
         If File.Exists(imagePath) Then
             pcb.Image = Image.FromFile(imagePath)
             pcb.SizeMode = PictureBoxSizeMode.Zoom
@@ -830,7 +846,16 @@ availableHours > 0 And capacity > 0 Then
         dgvEquipmentAlternatives.EndEdit()
         bs?.EndEdit()
 
-        ' Save Alt 1 to Form1.blocks and ThisProcessProps (as needed)
+        ' Save Alt 1 to Form1.blocks and ThisProcessProps (as needed), for each block left
+        ' earlier as it was left there, then for the block shown.
+        Dim shownBlock = CurrentBlock, shownTexts = GetAltGroup(1).Select(Function(tb) tb.Text).ToArray()
+        For Each kv In Alt1Texts
+            CurrentBlock = kv.Key
+            For j = 0 To kv.Value.Length - 1 : GetAltGroup(1)(j).Text = kv.Value(j) : Next
+            SaveAlt1ToProps()
+        Next
+        CurrentBlock = shownBlock
+        For j = 0 To shownTexts.Length - 1 : GetAltGroup(1)(j).Text = shownTexts(j) : Next
         SaveAlt1ToProps()
 
         DialogResult = DialogResult.OK

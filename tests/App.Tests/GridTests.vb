@@ -263,10 +263,14 @@ Public Class GridTests
                                                   AnswerMessageBox()
                                                   d.SwapWithAlt2ToolStripMenuItem.PerformClick()
                                                   seen.AddRange({d.txtMake1.Text, d.txtType1.Text, d.txtType2.Text})
+                                                  ' The swapped Alt 1 is kept through a change of block, and saved from another block.
+                                                  d.cboBlocks.SelectedIndex = 1 : d.cboBlocks.SelectedIndex = 0
+                                                  seen.Add(d.txtMake1.Text)
+                                                  d.cboBlocks.SelectedIndex = 1
                                                   AnswerMessageBox()
                                                   d.ToolStripCloseSave.PerformClick()
                                               End Sub)
-                   Assert.Equal({"", "Acme", "Acme", "Drum", alt1(0)}, seen)
+                   Assert.Equal({"", "Acme", "Acme", "Drum", alt1(0), "Acme"}, seen)
                    Dim alt = DirectCast(Field(f, "equipmentAltProps"), EquipmentAltProps).EquipmentAltLine.Single()
                    Assert.Equal({"2", alt1(0), alt1(1)}, {alt.Block, alt.Type, alt.Cost})
                    Dim unit = DirectCast(f.blocks(1).Tag, UnitProps)
