@@ -384,8 +384,9 @@ Public Class frmAnalyzeEquipment
                 ' The path goes into the Image textbox, which SaveAlternativeData stores for Alt
                 ' 2–4.
                 txt.Text = ofd.FileName  ' Store the file path in the textbox
-                If pcb.Image IsNot Nothing Then pcb.Image.Dispose()
+                Dim oldImage = pcb.Image
                 pcb.Image = Image.FromFile(ofd.FileName)
+                oldImage?.Dispose()
                 pcb.SizeMode = PictureBoxSizeMode.Zoom
             End If
         End Using
@@ -405,8 +406,8 @@ Public Class frmAnalyzeEquipment
 
     Private Sub TryLoadImage(ByVal txt As TextBox, ByVal pcb As PictureBox)
         Dim imagePath As String = txt.Text.Trim()
-        ' The picture shown is released first, so its file is not left open.
-        If pcb.Image IsNot Nothing Then pcb.Image.Dispose()
+        ' The picture shown is released once replaced, so its file is not left open.
+        Dim oldImage = pcb.Image
         If File.Exists(imagePath) Then
             pcb.Image = Image.FromFile(imagePath)
             pcb.SizeMode = PictureBoxSizeMode.Zoom
@@ -414,6 +415,7 @@ Public Class frmAnalyzeEquipment
             ' A path that isn't an existing file empties the picture on leaving the box.
             pcb.Image = Nothing
         End If
+        oldImage?.Dispose()
     End Sub
 
     Private Sub txtImage2_Leave(sender As Object, e As EventArgs) Handles txtImage2.Leave
