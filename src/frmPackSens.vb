@@ -105,8 +105,8 @@ Public Class frmPackSens
 
             ' Add row and set value
             Dim volRowIndex As Integer = dgvSensitivity.Rows.Add()
-            ' The " ton" suffix is stripped again before parsing and Val, so this format and those
-            ' parsers must match.
+            ' The " ton" suffix is stripped again before parsing, so this format and those parsers
+            ' must match.
             dgvSensitivity.Rows(volRowIndex).Cells(0).Value = volValue.ToString("#.##") & " ton"
 
         Next
@@ -261,13 +261,22 @@ Public Class frmPackSens
             Return
         End If
 
+        ' A cell that Calculate has not filled yet holds no margin to save.
+        If selectedCell.Value Is Nothing Then
+            MessageBox.Show("Please press Calculate first, then select a margin cell.",
+                        "No Margin", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return
+        End If
+
         ' Get volume from first column
         Dim volString As String = ""
         If rowIndex > 0 AndAlso dgvSensitivity.Rows(rowIndex).Cells(0).Value IsNot Nothing Then
             volString = dgvSensitivity.Rows(rowIndex).Cells(0).Value.ToString()
         End If
         volString = volString.Replace("ton", "").Trim()
-        Dim clickedVolume As Double = Val(volString)
+        ' The label was written in the current culture, so it is read back in it.
+        Dim clickedVolume As Double
+        Double.TryParse(volString, clickedVolume)
 
         ' Get packaging cost change from top row
         Dim percentChange As String = ""
@@ -303,8 +312,8 @@ Public Class frmPackSens
         ' calculation leaves them at the last row's volume.
         Form1.CalculateMassBalanceAndPnL(clickedVolume)
 
-        ' Only check for positive operating profit
-        If GlobalVariables.OperatingProfit <= 0 Then
+        ' Only check for positive operating profit, at base and in the selected cell
+        If GlobalVariables.OperatingProfit <= 0 OrElse marginAsPercent <= 0 Then
             MessageBox.Show("Scenario cannot be saved because the operating profit is zero or negative." & vbCrLf & "(Economic Modeling is done on positive ROI)", "Invalid Scenario", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return
         End If

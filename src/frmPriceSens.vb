@@ -269,14 +269,22 @@ Public Class frmPriceSens
             Exit Sub
         End If
 
+        ' A cell that Calculate has not filled yet holds no margin to save.
+        If selectedCell.Value Is Nothing Then
+            MessageBox.Show("Please press Calculate first, then select a margin cell.", "No Margin",
+                       MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
         ' Get Volume from row label
         Dim volLabel As String = ""
         If rowIndex > 0 AndAlso dgvSensitivity.Rows(rowIndex).Cells(0).Value IsNot Nothing Then
             volLabel = dgvSensitivity.Rows(rowIndex).Cells(0).Value.ToString()
         End If
         volLabel = volLabel.Replace("ton", "").Trim()
-        ' Val always reads a period as the decimal point, whatever the current culture is.
-        Dim vol As Double = Val(volLabel)
+        ' The label was written in the current culture, so it is read back in it.
+        Dim vol As Double
+        Double.TryParse(volLabel, vol)
 
         ' Get Price Variation from column header
         Dim priceVarLabel As String = ""
@@ -314,8 +322,8 @@ Public Class frmPriceSens
         ' Recalculate with the actual target volume to get the revenue components
         Form1.CalculateMassBalanceAndPnL(vol)
 
-        ' Validate that operating profit is positive before saving
-        If GlobalVariables.OperatingProfit <= 0 Then
+        ' Validate that operating profit is positive before saving, at base and in the selected cell
+        If GlobalVariables.OperatingProfit <= 0 OrElse margin <= 0 Then
             MessageBox.Show("Scenario cannot be saved because the operating profit is zero or negative." & vbCrLf &
                        "(Economic Modeling is done on positive ROI)",
                        "Invalid Scenario", MessageBoxButtons.OK, MessageBoxIcon.Warning)

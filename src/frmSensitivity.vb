@@ -286,6 +286,12 @@ Public Class frmSensitivity
             Exit Sub
         End If
 
+        ' A cell that Calculate has not filled yet holds no margin to save.
+        If selectedCell.Value Is Nothing Then
+            MessageBox.Show("Please press Calculate first, then select a margin cell.", "No Margin", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
         ' Get volume value from the first column of the selected row
         Dim volumeText = ""
         If volumeRow > 0 AndAlso dgvSensitivity.Rows(volumeRow).Cells(0).Value IsNot Nothing Then ' Volume is in colum 0 of data rows
@@ -293,8 +299,9 @@ Public Class frmSensitivity
         End If
         ' Clean up volume text (remove "ton") before converting
         volumeText = volumeText.Replace("ton", "").Trim()
-        ' Val reads up to the first character it cannot parse.
-        Dim selectedVolume = Val(volumeText)
+        ' The label was written in the current culture, so it is read back in it.
+        Dim selectedVolume As Double
+        Double.TryParse(volumeText, selectedVolume)
 
         ' Find the price change value from the header of the selected column
         Dim priceChangeText = ""
@@ -333,9 +340,9 @@ Public Class frmSensitivity
 
         ' 3) CALCULATE REVENUE AND COGS
         Form1.CalculateMassBalanceAndPnL(selectedVolume)
-        ' The check uses the unvaried operating profit at the selected volume, not the margin of
+        ' The check uses the unvaried operating profit at the selected volume and the margin of
         ' the selected cell.
-        If GlobalVariables.OperatingProfit <= 0 Then
+        If GlobalVariables.OperatingProfit <= 0 OrElse margin <= 0 Then
             MessageBox.Show("Scenario cannot be saved because the operating profit is zero or negative." & vbCrLf &
                        "(Economic Modeling is done on positive ROI)",
                        "Invalid Scenario",

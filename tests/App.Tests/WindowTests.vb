@@ -41,15 +41,22 @@ Public Class WindowTests
 
     ''' <summary>
     ''' Ticks the first item of a sensitivity window, calculates, and saves the scenario of the 0%
-    ''' cell at the project's volume.
+    ''' cell at the project's volume; a cell not yet calculated is not saved. Then, in a culture
+    ''' with a decimal comma and with a thin profit, the loss column's cell is refused and the 0%
+    ''' cell is saved at the row's fractional volume.
     ''' </summary>
-    Private Sub CheckSensitivity(Of T As Form)(handler As String)
+    Private Sub CheckSensitivity(Of T As Form)(handler As String, loss As Integer)
         Ui.Run(Sub()
                    Dim f = BuildProject()
                    Dim margin = GlobalVariables.OperatingMargin
                    Dim saved As List(Of String) = Nothing
                    Drive(Of T)(f, handler, Sub(w)
                                                Dim table = DirectCast(w.Controls.Find("dgvSensitivity", True)(0), DataGridView)
+                                               table.CurrentCell = table.Rows(5).Cells(4)
+                                               Dim empty = Ui.AnswerMessageBox()
+                                               Invoke(w, "ToolStripSaveScenario_Click", Nothing, EventArgs.Empty)
+                                               Assert.Contains("Calculate", empty.Single())
+                                               Assert.Empty(GlobalVariables.Scenarios)
                                                DirectCast(w.Controls.Find("dgvSelectToModify", True)(0), DataGridView).Rows(0).Cells(0).Value = True
                                                DirectCast(w.Controls.Find("btnCalc", True)(0), Button).PerformClick()
                                                ' Row 5 is the project's volume, column 4 the 0% change.
@@ -61,22 +68,50 @@ Public Class WindowTests
                                            End Sub)
                    Assert.Contains("Scenario saved", saved.Single())
                    Assert.Equal(GlobalVariables.Revenue, GlobalVariables.Scenarios.Single().Revenue, 3)
+
+                   Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                   Try
+                       Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                       ' At 201 t row 4 is 100.5 t; the sale price leaves a 1% margin there.
+                       f.showVolume.Value = 201
+                       f.CalculateMassBalanceAndPnL(100.5)
+                       f.productProps.ProductLines(0).Value = 1.01 * (GlobalVariables.Revenue - GlobalVariables.OperatingProfit) / 100.5
+                       f.CalculateMassBalanceAndPnL(100.5)
+                       Dim revenue = GlobalVariables.Revenue
+                       GlobalVariables.Scenarios.Clear()
+                       Drive(Of T)(f, handler, Sub(w)
+                                                   Dim table = DirectCast(w.Controls.Find("dgvSensitivity", True)(0), DataGridView)
+                                                   DirectCast(w.Controls.Find("dgvSelectToModify", True)(0), DataGridView).Rows(0).Cells(0).Value = True
+                                                   DirectCast(w.Controls.Find("btnCalc", True)(0), Button).PerformClick()
+                                                   Assert.True(CDbl(table.Rows(4).Cells(loss).Value) < 0)
+                                                   table.CurrentCell = table.Rows(4).Cells(loss)
+                                                   Dim refused = Ui.AnswerMessageBox()
+                                                   Invoke(w, "ToolStripSaveScenario_Click", Nothing, EventArgs.Empty)
+                                                   Assert.Contains("zero or negative", refused.Single())
+                                                   table.CurrentCell = table.Rows(4).Cells(4)
+                                                   Ui.AnswerMessageBox()
+                                                   Invoke(w, "ToolStripSaveScenario_Click", Nothing, EventArgs.Empty)
+                                               End Sub)
+                       Assert.Equal(revenue, GlobalVariables.Scenarios.Single().Revenue, 3)
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                   End Try
                End Sub)
     End Sub
 
     <Fact>
     Public Sub IngredientsSensitivityCalculatesAndSavesScenario()
-        CheckSensitivity(Of frmSensitivity)("btnSensitivity_Click")
+        CheckSensitivity(Of frmSensitivity)("btnSensitivity_Click", 7)
     End Sub
 
     <Fact>
     Public Sub PackagingSensitivityCalculatesAndSavesScenario()
-        CheckSensitivity(Of frmPackSens)("btnfrmPackSens_Click")
+        CheckSensitivity(Of frmPackSens)("btnfrmPackSens_Click", 7)
     End Sub
 
     <Fact>
     Public Sub SalePriceSensitivityCalculatesAndSavesScenario()
-        CheckSensitivity(Of frmPriceSens)("btnPriceSens_Click")
+        CheckSensitivity(Of frmPriceSens)("btnPriceSens_Click", 1)
     End Sub
 
     <Fact>
