@@ -258,10 +258,11 @@ Public Class frmInvestorHub
             If row.Cells(0).Value Is Nothing Then Continue For
 
             Dim varName As String = row.Cells(0).Value.ToString()
-            ' Val re-reads the "0.0" text, so the chart works at one-decimal precision.
-            Dim baseROI As Double = Val(row.Cells(1).Value)
-            Dim roiLow0_9 As Double = Val(row.Cells(2).Value)    ' ROI at -10%
-            Dim roiHigh1_1 As Double = Val(row.Cells(3).Value)   ' ROI at +10%
+            ' CDbl re-reads the "0.0" text in the culture it was written in, so the chart works at
+            ' one-decimal precision.
+            Dim baseROI As Double = CDbl(row.Cells(1).Value)
+            Dim roiLow0_9 As Double = CDbl(row.Cells(2).Value)    ' ROI at -10%
+            Dim roiHigh1_1 As Double = CDbl(row.Cells(3).Value)   ' ROI at +10%
 
             ' Difference from base
             Dim lowDelta As Double = roiLow0_9 - baseROI     ' Δ ROI for –10 %
@@ -775,7 +776,7 @@ Public Class frmInvestorHub
     Private Function CalcNPV(discountRate As Double,
                          cashFlows As List(Of Double)) As Double
         Dim npv As Double = 0
-        For t As Integer = 1 To cashFlows.Count - 1
+        For t As Integer = 0 To cashFlows.Count - 1
             ' For example, 100,000 at t = 2 with r = 0.08 contributes 100,000 / 1.1664, or about
             ' 85,734.
             npv += cashFlows(t) / (1 + discountRate) ^ t
@@ -1038,6 +1039,8 @@ Public Class frmInvestorHub
         chartMC.ChartAreas("MC_Area").AxisX.Maximum = baseROI + 50
 
         ' ----- Run 1000 iterations -----
+        ' A second click while the delays below are awaited would start a run over this one.
+        btnRunMC.Enabled = False
         For i As Integer = 1 To 1000
             Dim revenue As Double = RandNormal(baseRevenue, sdRevenue)
             Dim cogs As Double = RandNormal(baseCOGS, sdCOGS)
@@ -1065,6 +1068,7 @@ Public Class frmInvestorHub
                 Await System.Threading.Tasks.Task.Delay(150)
             End If
         Next
+        btnRunMC.Enabled = True
         ' ----- Descriptive statistics -----
 
         ' 1. Pull all ROI samples into a list

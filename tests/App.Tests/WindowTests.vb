@@ -193,6 +193,11 @@ Public Class WindowTests
                                  Dim npv = w.lblNPV.Text
                                  w.txtDiscountRate.Text = "20"
                                  Assert.NotEqual(npv, w.lblNPV.Text)
+                                 ' Undiscounted, the NPV is the sum of the flows: minus the fund raising in year 0, then profit less adjustments and capital investment.
+                                 w.txtDiscountRate.Text = "0"
+                                 Dim g = w.dgvCashflow
+                                 Dim flows = -1000 * CDbl(w.txtFundRaising.Text) + Enumerable.Range(1, g.ColumnCount - 1).Sum(Function(c) CDbl(g(c, 2).Value) - CDbl(g(c, 4).Value) - CDbl(g(c, 3).Value))
+                                 Assert.Equal($"NPV = {flows:C0}", w.lblNPV.Text)
 
                                  w.dgvScenarios.Rows(1).Selected = True
                                  Dim asked = Ui.AnswerMessageBox(DialogResult.Yes)
@@ -201,6 +206,26 @@ Public Class WindowTests
                                  Assert.Equal({first}, GlobalVariables.Scenarios)
                                  Assert.Equal(1, w.dgvScenarios.Rows.Count)
                              End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub InvestorHubTornadoShowsTheSensitivityTableInACommaCulture()
+        Ui.Run(Sub()
+                   Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                   Try
+                       Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                       OpenHub(Sub(w)
+                                   ' Each pair of bars is a driver's ROI at -10% and +10% less its base ROI, as the table shows them.
+                                   For Each row As DataGridViewRow In w.dgvSensitivity.Rows
+                                       Dim i = w.chartSensitivity.Series(0).Points.ToList().FindIndex(Function(p) p.AxisLabel = " " & CStr(row.Cells(0).Value))
+                                       Assert.Equal(CDbl(row.Cells(2).Value) - CDbl(row.Cells(1).Value), w.chartSensitivity.Series(0).Points(i).YValues(0), 6)
+                                       Assert.Equal(CDbl(row.Cells(3).Value) - CDbl(row.Cells(1).Value), w.chartSensitivity.Series(1).Points(i).YValues(0), 6)
+                                   Next
+                               End Sub)
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                   End Try
+               End Sub)
     End Sub
 
     <Fact>
@@ -226,9 +251,14 @@ Public Class WindowTests
     Public Sub InvestorHubMonteCarloFillsStatistics()
         Ui.Run(Sub() OpenHub(Sub(w)
                                  w.btnRunMC.PerformClick()
+                                 ' A second click during the run starts no second run.
+                                 w.btnRunMC.PerformClick()
                                  Dim done = Ui.AnswerMessageBox()
+                                 Dim again = Ui.AnswerMessageBox()
                                  Dim until = Now.AddSeconds(30)
                                  Do While done.Count = 0 AndAlso Now < until : Application.DoEvents() : Loop
+                                 Wait(1)
+                                 Assert.Empty(again)
                                  ' The histogram centres on the scenario's own ROI, operating profit over its capital, within 3%.
                                  Dim average = Double.Parse(w.lblStats.Text.Split(":"c, "%"c)(1), Globalization.CultureInfo.CurrentCulture)
                                  Assert.InRange(average, GlobalVariables.Scenarios(0).ROI * 0.97, GlobalVariables.Scenarios(0).ROI * 1.03)
