@@ -104,35 +104,35 @@ Public Class frmProcessProps
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         ThisProcessProps.ProcessName = txtProcessName.Text
         ThisProcessProps.ProdName = txtProductName.Text
-        ' Val reads leading digits with "." as the decimal point and ignores the rest, so "12abc"
-        ' gives 12 and "1,000" gives 1. The P&L items use ParseDoubleOrZero instead, which follows
-        ' the current culture and turns "12abc" into 0.
-        ThisProcessProps.AnnualVolume = Val(txtAnnualVolume.Text)
-        ThisProcessProps.LaborRate = Val(txtLaborRate.Text)
-        ThisProcessProps.KWHrCost = Val(txtKWHrCost.Text)
-        ThisProcessProps.ProcessThroughput = Val(txtThroughput.Text)
+        ' ParseDoubleOrZero reads the text in the current culture, the one Load wrote it in, so
+        ' "1,000" gives 1000 where "," groups thousands; "12abc" gives 0.
+        ThisProcessProps.AnnualVolume = ParseDoubleOrZero(txtAnnualVolume)
+        ThisProcessProps.LaborRate = ParseDoubleOrZero(txtLaborRate)
+        ThisProcessProps.KWHrCost = ParseDoubleOrZero(txtKWHrCost)
+        txtThroughput_Leave(txtThroughput, EventArgs.Empty) ' OK by Enter does not leave the box
+        ThisProcessProps.ProcessThroughput = ParseDoubleOrZero(txtThroughput)
         ThisProcessProps.FootSingle = rdbFootSingle.Checked
         ThisProcessProps.FootBlock = rdbFootBlock.Checked
-        ThisProcessProps.IndirectLaborFTE = Val(txtIndirectLaborFTE.Text)
-        ThisProcessProps.IndirectLaborRate = Val(txtIndirectLaborRate.Text)
-        ThisProcessProps.EquipmentCost = Val(txtEquipmentCost.Text)
-        ThisProcessProps.UtilitiesMaintenance = Val(txtUtilitiesMaintenance.Text)
-        ThisProcessProps.UtilitiesLaborFTE = Val(txtUtilitiesLaborFTE.Text)
-        ThisProcessProps.UtilitiesEnergy = Val(txtUtilitiesEnergy.Text)
-        ThisProcessProps.UtilitiesFootprint = Val(txtUtilitiesFootprint.Text)
-        ThisProcessProps.QualityCompliance = Val(txtQualityCompliance.Text)
-        ThisProcessProps.FacilityWhole = Val(txtFacilityWhole.Text)
-        ThisProcessProps.FacilityOverheadPercent = Val(txtFacilityOverheadPercent.Text)
-        ThisProcessProps.FacilityRent = Val(txtFacilityRent.Text)
-        ThisProcessProps.OtherInvestment = Val(txtOtherInvestment.Text)
+        ThisProcessProps.IndirectLaborFTE = ParseDoubleOrZero(txtIndirectLaborFTE)
+        ThisProcessProps.IndirectLaborRate = ParseDoubleOrZero(txtIndirectLaborRate)
+        ThisProcessProps.EquipmentCost = ParseDoubleOrZero(txtEquipmentCost)
+        ThisProcessProps.UtilitiesMaintenance = ParseDoubleOrZero(txtUtilitiesMaintenance)
+        ThisProcessProps.UtilitiesLaborFTE = ParseDoubleOrZero(txtUtilitiesLaborFTE)
+        ThisProcessProps.UtilitiesEnergy = ParseDoubleOrZero(txtUtilitiesEnergy)
+        ThisProcessProps.UtilitiesFootprint = ParseDoubleOrZero(txtUtilitiesFootprint)
+        ThisProcessProps.QualityCompliance = ParseDoubleOrZero(txtQualityCompliance)
+        ThisProcessProps.FacilityWhole = ParseDoubleOrZero(txtFacilityWhole)
+        ThisProcessProps.FacilityOverheadPercent = ParseDoubleOrZero(txtFacilityOverheadPercent)
+        ThisProcessProps.FacilityRent = ParseDoubleOrZero(txtFacilityRent)
+        ThisProcessProps.OtherInvestment = ParseDoubleOrZero(txtOtherInvestment)
         ThisProcessProps.FootSingle = rdbFootSingle.Checked
         ThisProcessProps.FootBlock = rdbFootBlock.Checked
         ThisProcessProps.FootBlock = rdbFootBlock.Checked
-        ThisProcessProps.StartupScheduledHours = Val(txtStartupScheduledHours.Text)
-        ThisProcessProps.StartupShutdownHours = Val(txtStartupShutdownHours.Text)
-        ThisProcessProps.MaterialLossPercent = Val(txtMaterialLossPercent.Text)
-        ThisProcessProps.CleaningCost = Val(txtCleaningCost.Text)
-        ThisProcessProps.SUSDCrewSize = Val(txtSUSDCrewSize.Text)
+        ThisProcessProps.StartupScheduledHours = ParseDoubleOrZero(txtStartupScheduledHours)
+        ThisProcessProps.StartupShutdownHours = ParseDoubleOrZero(txtStartupShutdownHours)
+        ThisProcessProps.MaterialLossPercent = ParseDoubleOrZero(txtMaterialLossPercent)
+        ThisProcessProps.CleaningCost = ParseDoubleOrZero(txtCleaningCost)
+        ThisProcessProps.SUSDCrewSize = ParseDoubleOrZero(txtSUSDCrewSize)
         ThisProcessProps.PercentYield = nudUtilization.Value
         ThisProcessProps.NumberOfShifts = nudShifts.Value
         ThisProcessProps.WorkingDays = nudDays.Value
@@ -147,13 +147,13 @@ Public Class frmProcessProps
     End Sub
 
     ''' <summary>
-    ''' Any text that is not numeric or is 0 or less is replaced with 1 as it is typed, so clearing
-    ''' the box leaves 1. Writing "1" raises this event again, but 1 passes both checks, so it stops
-    ''' there. It also runs when Load fills the box.
+    ''' Any text that is not numeric or is 0 or less is replaced with 1 when the box is left or OK
+    ''' is pressed, so a box left empty gives 1. While typing the text is left alone, so a value
+    ''' below one such as 0.5 can be typed.
     ''' </summary>
-    Private Sub txtThroughput_TextChanged(sender As Object, e As EventArgs) Handles txtThroughput.TextChanged
+    Private Sub txtThroughput_Leave(sender As Object, e As EventArgs) Handles txtThroughput.Leave
         If IsNumeric(txtThroughput.Text) Then
-            If Val(txtThroughput.Text) <= 0 Then
+            If ParseDoubleOrZero(txtThroughput) <= 0 Then
                 txtThroughput.Text = 1
             End If
         Else

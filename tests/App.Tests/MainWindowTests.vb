@@ -219,6 +219,26 @@ Public Class MainWindowTests
                    AnswerMessageBox()
                    f.ToolStripProcess.PerformClick()
                    Assert.Equal("Skimming", f.showProcessName.Text)
+
+                   ' With a decimal comma, OK keeps a fractional rate left unchanged, and a throughput below one typed key by key.
+                   Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                   Try
+                       Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                       Dim props = DirectCast(Field(f, "processProps"), ProcessProps)
+                       props.LaborRate = 25.5
+                       Ui.Answer(Of frmProcessProps)(Sub(d)
+                                                         d.txtThroughput.SelectAll()
+                                                         For Each key In {"0", ",", "5"}
+                                                             d.txtThroughput.SelectedText = key
+                                                         Next
+                                                         d.btnOK.PerformClick()
+                                                     End Sub)
+                       AnswerMessageBox()
+                       f.ToolStripProcess.PerformClick()
+                       Assert.Equal({25.5, 0.5}, {props.LaborRate, props.ProcessThroughput})
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                   End Try
                End Sub)
     End Sub
 
