@@ -41,15 +41,22 @@ Public Class WindowTests
 
     ''' <summary>
     ''' Ticks the first item of a sensitivity window, calculates, and saves the scenario of the 0%
-    ''' cell at the project's volume.
+    ''' cell at the project's volume; a cell not yet calculated is not saved. Then, in a culture
+    ''' with a decimal comma and with a thin profit, the loss column's cell is refused and the 0%
+    ''' cell is saved at the row's fractional volume.
     ''' </summary>
-    Private Sub CheckSensitivity(Of T As Form)(handler As String)
+    Private Sub CheckSensitivity(Of T As Form)(handler As String, loss As Integer)
         Ui.Run(Sub()
                    Dim f = BuildProject()
                    Dim margin = GlobalVariables.OperatingMargin
                    Dim saved As List(Of String) = Nothing
                    Drive(Of T)(f, handler, Sub(w)
                                                Dim table = DirectCast(w.Controls.Find("dgvSensitivity", True)(0), DataGridView)
+                                               table.CurrentCell = table.Rows(5).Cells(4)
+                                               Dim empty = Ui.AnswerMessageBox()
+                                               Invoke(w, "ToolStripSaveScenario_Click", Nothing, EventArgs.Empty)
+                                               Assert.Contains("Calculate", empty.Single())
+                                               Assert.Empty(GlobalVariables.Scenarios)
                                                DirectCast(w.Controls.Find("dgvSelectToModify", True)(0), DataGridView).Rows(0).Cells(0).Value = True
                                                DirectCast(w.Controls.Find("btnCalc", True)(0), Button).PerformClick()
                                                ' Row 5 is the project's volume, column 4 the 0% change.
@@ -61,22 +68,50 @@ Public Class WindowTests
                                            End Sub)
                    Assert.Contains("Scenario saved", saved.Single())
                    Assert.Equal(GlobalVariables.Revenue, GlobalVariables.Scenarios.Single().Revenue, 3)
+
+                   Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                   Try
+                       Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                       ' At 201 t row 4 is 100.5 t; the sale price leaves a 1% margin there.
+                       f.showVolume.Value = 201
+                       f.CalculateMassBalanceAndPnL(100.5)
+                       f.productProps.ProductLines(0).Value = 1.01 * (GlobalVariables.Revenue - GlobalVariables.OperatingProfit) / 100.5
+                       f.CalculateMassBalanceAndPnL(100.5)
+                       Dim revenue = GlobalVariables.Revenue
+                       GlobalVariables.Scenarios.Clear()
+                       Drive(Of T)(f, handler, Sub(w)
+                                                   Dim table = DirectCast(w.Controls.Find("dgvSensitivity", True)(0), DataGridView)
+                                                   DirectCast(w.Controls.Find("dgvSelectToModify", True)(0), DataGridView).Rows(0).Cells(0).Value = True
+                                                   DirectCast(w.Controls.Find("btnCalc", True)(0), Button).PerformClick()
+                                                   Assert.True(CDbl(table.Rows(4).Cells(loss).Value) < 0)
+                                                   table.CurrentCell = table.Rows(4).Cells(loss)
+                                                   Dim refused = Ui.AnswerMessageBox()
+                                                   Invoke(w, "ToolStripSaveScenario_Click", Nothing, EventArgs.Empty)
+                                                   Assert.Contains("zero or negative", refused.Single())
+                                                   table.CurrentCell = table.Rows(4).Cells(4)
+                                                   Ui.AnswerMessageBox()
+                                                   Invoke(w, "ToolStripSaveScenario_Click", Nothing, EventArgs.Empty)
+                                               End Sub)
+                       Assert.Equal(revenue, GlobalVariables.Scenarios.Single().Revenue, 3)
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                   End Try
                End Sub)
     End Sub
 
     <Fact>
     Public Sub IngredientsSensitivityCalculatesAndSavesScenario()
-        CheckSensitivity(Of frmSensitivity)("btnSensitivity_Click")
+        CheckSensitivity(Of frmSensitivity)("btnSensitivity_Click", 7)
     End Sub
 
     <Fact>
     Public Sub PackagingSensitivityCalculatesAndSavesScenario()
-        CheckSensitivity(Of frmPackSens)("btnfrmPackSens_Click")
+        CheckSensitivity(Of frmPackSens)("btnfrmPackSens_Click", 7)
     End Sub
 
     <Fact>
     Public Sub SalePriceSensitivityCalculatesAndSavesScenario()
-        CheckSensitivity(Of frmPriceSens)("btnPriceSens_Click")
+        CheckSensitivity(Of frmPriceSens)("btnPriceSens_Click", 1)
     End Sub
 
     <Fact>
@@ -158,6 +193,11 @@ Public Class WindowTests
                                  Dim npv = w.lblNPV.Text
                                  w.txtDiscountRate.Text = "20"
                                  Assert.NotEqual(npv, w.lblNPV.Text)
+                                 ' Undiscounted, the NPV is the sum of the flows: minus the fund raising in year 0, then profit less adjustments and capital investment.
+                                 w.txtDiscountRate.Text = "0"
+                                 Dim g = w.dgvCashflow
+                                 Dim flows = -1000 * CDbl(w.txtFundRaising.Text) + Enumerable.Range(1, g.ColumnCount - 1).Sum(Function(c) CDbl(g(c, 2).Value) - CDbl(g(c, 4).Value) - CDbl(g(c, 3).Value))
+                                 Assert.Equal($"NPV = {flows:C0}", w.lblNPV.Text)
 
                                  w.dgvScenarios.Rows(1).Selected = True
                                  Dim asked = Ui.AnswerMessageBox(DialogResult.Yes)
@@ -166,6 +206,26 @@ Public Class WindowTests
                                  Assert.Equal({first}, GlobalVariables.Scenarios)
                                  Assert.Equal(1, w.dgvScenarios.Rows.Count)
                              End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub InvestorHubTornadoShowsTheSensitivityTableInACommaCulture()
+        Ui.Run(Sub()
+                   Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                   Try
+                       Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                       OpenHub(Sub(w)
+                                   ' Each pair of bars is a driver's ROI at -10% and +10% less its base ROI, as the table shows them.
+                                   For Each row As DataGridViewRow In w.dgvSensitivity.Rows
+                                       Dim i = w.chartSensitivity.Series(0).Points.ToList().FindIndex(Function(p) p.AxisLabel = " " & CStr(row.Cells(0).Value))
+                                       Assert.Equal(CDbl(row.Cells(2).Value) - CDbl(row.Cells(1).Value), w.chartSensitivity.Series(0).Points(i).YValues(0), 6)
+                                       Assert.Equal(CDbl(row.Cells(3).Value) - CDbl(row.Cells(1).Value), w.chartSensitivity.Series(1).Points(i).YValues(0), 6)
+                                   Next
+                               End Sub)
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                   End Try
+               End Sub)
     End Sub
 
     <Fact>
@@ -191,9 +251,14 @@ Public Class WindowTests
     Public Sub InvestorHubMonteCarloFillsStatistics()
         Ui.Run(Sub() OpenHub(Sub(w)
                                  w.btnRunMC.PerformClick()
+                                 ' A second click during the run starts no second run.
+                                 w.btnRunMC.PerformClick()
                                  Dim done = Ui.AnswerMessageBox()
+                                 Dim again = Ui.AnswerMessageBox()
                                  Dim until = Now.AddSeconds(30)
                                  Do While done.Count = 0 AndAlso Now < until : Application.DoEvents() : Loop
+                                 Wait(1)
+                                 Assert.Empty(again)
                                  ' The histogram centres on the scenario's own ROI, operating profit over its capital, within 3%.
                                  Dim average = Double.Parse(w.lblStats.Text.Split(":"c, "%"c)(1), Globalization.CultureInfo.CurrentCulture)
                                  Assert.InRange(average, GlobalVariables.Scenarios(0).ROI * 0.97, GlobalVariables.Scenarios(0).ROI * 1.03)
