@@ -455,9 +455,10 @@ Public Class frmIngredients
             cb.Items.Clear()
             cb.Items.AddRange(headers.Cast(Of Object)().ToArray())
             ' "<None>" is added after the headers, so combo index i is still header i. SetIfFound
-            ' relies on this. Without auto-mapping, every field starts on the first header.
+            ' relies on this. Without auto-mapping, the name starts on the first header and every
+            ' other field on "<None>".
             cb.Items.Add(MAP_NONE)
-            If cb.Items.Count > 0 Then cb.SelectedIndex = 0
+            If cb.Items.Count > 0 Then cb.SelectedIndex = If(cb Is CmbName, 0, cb.Items.Count - 1)
         Next
         If autoMap Then AutoMapHeaders(headers)
     End Sub

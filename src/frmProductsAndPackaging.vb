@@ -775,9 +775,9 @@ Public Class frmProductsAndPackaging
         End Sub
 
         ''' <summary>
-        ''' Headers are added first and &lt;None&gt; last, so combo index i is header i. Index 0 is
-        ''' selected by default, so every combo starts on the first column until AutoMap finds a
-        ''' better match.
+        ''' Headers are added first and &lt;None&gt; last, so combo index i is header i. The name
+        ''' combo starts on the first column and every other combo on &lt;None&gt; until AutoMap
+        ''' finds a match.
         ''' </summary>
         Public Sub LoadHeaders(headers As IEnumerable(Of String))
             For Each cb In {Cmb1, Cmb2, Cmb3, Cmb4, Cmb5}
@@ -787,7 +787,7 @@ Public Class frmProductsAndPackaging
                 ' Always add None
                 cb.Items.Add(MapNoneText)
                 ' This check always passes, because <None> was just added.
-                If cb.Items.Count > 0 Then cb.SelectedIndex = 0
+                If cb.Items.Count > 0 Then cb.SelectedIndex = If(cb Is Cmb1, 0, cb.Items.Count - 1)
             Next
 
             ' After populating, try to map columns

@@ -196,6 +196,8 @@ Public Class GridTests
                    Assert.Equal("Sugar", line.IngredientName)
                    Assert.Equal(100, line.IngredientPercent)
                    Assert.Equal(2.5, line.IngredientCost)
+                   ' The sheet has no number or comment column, so those fields stay unmapped.
+                   Assert.Equal({"", ""}, {line.IngredientNumber & "", line.IngredientComment & ""})
                End Sub)
     End Sub
 
@@ -239,8 +241,10 @@ Public Class GridTests
                    Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
                    Assert.Equal({"Bread"}, f.productProps.ProductLines.Select(Function(p) p.ProductName))
                    Assert.Equal(10, f.productProps.ProductLines(0).Value)
+                   Assert.Equal({"", ""}, {f.productProps.ProductLines(0).ProductNumber & "", f.productProps.ProductLines(0).Comment & ""})
                    Assert.Equal({"Box"}, f.packagingProps.PackagingLines.Select(Function(p) p.PackagingName))
                    Assert.Equal(1.5, f.packagingProps.PackagingLines(0).PackagingCost)
+                   Assert.Equal("", f.packagingProps.PackagingLines(0).PackagingNumber & "")
                End Sub)
     End Sub
     <Fact>
