@@ -345,8 +345,9 @@ Public Class frmIngredients
                 Dim pv = If(cPct.DataType = XLDataType.Number,
                             cPct.GetDouble(),
                             ParseDoubleOrZero(cPct.GetString()))
-                ' The sheet value is treated as a fraction, so 0.25 becomes 25.
-                pv = pv * 100
+                ' A fraction is scaled, so 0.25 becomes 25. Values above 1 and text with a percent
+                ' sign, such as 25 or "25%", are already whole percents.
+                If pv <= 1 AndAlso (cPct.DataType = XLDataType.Number OrElse Not cPct.GetString().Contains("%")) Then pv = pv * 100
                 line.IngredientPercent = pv
               End If
 

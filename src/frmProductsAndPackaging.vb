@@ -406,10 +406,10 @@ Public Class frmProductsAndPackaging
                             Else
                                 pct = ParseDoubleOrZero(cPct.GetString())
                             End If
-                            ' Percent cells are read as fractions and scaled to the 0–100 range
-                            ' the grid shows, so 0.25 becomes 25. Text cells get the same scaling
-                            ' after parsing, so the text "0.25" also becomes 25.
-                            pct = pct * 100.0
+                            ' Fractions are scaled to the 0–100 range the grid shows, so 0.25 and
+                            ' the text "0.25" become 25. Values above 1 and text with a percent
+                            ' sign, such as 25 or "25%", are already whole percents.
+                            If pct <= 1 AndAlso (cPct.DataType = XLDataType.Number OrElse Not cPct.GetString().Contains("%")) Then pct = pct * 100.0
                             pl.Percent = pct
                         End If
 
