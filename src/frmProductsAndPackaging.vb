@@ -286,7 +286,7 @@ Public Class frmProductsAndPackaging
                         Return
                     End If
 
-                    Dim dlg As New ExcelImportDialog5(
+                    Using dlg As New ExcelImportDialog5(
                     sheetNames,
                     "Import Products from Excel",
                     "Product Name:", "Product Number:", "Percent:", "Value ($/ton):", "Comment:"
@@ -437,6 +437,7 @@ Public Class frmProductsAndPackaging
                     ProductsGrid.Refresh()
                     MessageBox.Show($"Imported {added} product line(s) from '{chosenSheetName}'.",
                                 "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End Using
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Excel product import failed: " & ex.Message, "Error",
@@ -462,7 +463,7 @@ Public Class frmProductsAndPackaging
                         Return
                     End If
 
-                    Dim dlg As New ExcelImportDialog5(
+                    Using dlg As New ExcelImportDialog5(
                     sheetNames,
                     "Import Packaging from Excel",
                     "Packaging Name:", "Packaging Number:", "Usage (#/ton):", "Cost ($):", "Comment:")
@@ -583,6 +584,7 @@ Public Class frmProductsAndPackaging
                     PackagingGrid.Refresh()
                     MessageBox.Show($"Imported {added} packaging line(s) from '{chosenSheetName}'.",
                                 "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End Using
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Excel packaging import failed: " & ex.Message, "Error",
