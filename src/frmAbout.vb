@@ -28,6 +28,11 @@ Public Class frmAbout
         Me.Close()
     End Sub
 
+    Private Sub frmAbout_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' The timer is not in components, so closing the form would leave it ticking.
+        Timer1.Dispose()
+    End Sub
+
     Private Sub lnkWebsite_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkWebsite.LinkClicked
         Process.Start("https://yourwebsite.com")
     End Sub
@@ -98,8 +103,10 @@ Public Class frmAbout
             Next
         End Using
 
-        ' Display 
+        ' Display, then free the frame it replaces
+        Dim shown = PictureBox1.Image
         PictureBox1.Image = CType(buffer.Clone(), Bitmap)
+        shown?.Dispose()
     End Sub
 
     Private Sub lblDescription_Click(sender As Object, e As EventArgs)

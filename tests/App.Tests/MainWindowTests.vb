@@ -252,6 +252,14 @@ Public Class MainWindowTests
                    f.AboutTEANevigatorToolStripMenuItem.PerformClick()
                    Dim about = Application.OpenForms.OfType(Of frmAbout)().Single()
                    Assert.StartsWith("Version ", about.lblVersion.Text)
+                   ' Each frame frees the one it replaces, and closing stops the animation.
+                   Invoke(about, "Timer1_Tick", about, EventArgs.Empty)
+                   Dim frame = about.PictureBox1.Image
+                   Invoke(about, "Timer1_Tick", about, EventArgs.Empty)
+                   Assert.Throws(Of ArgumentException)(Function() frame.Width)
+                   Dim timer = CType(Field(about, "_Timer1"), System.Windows.Forms.Timer)
+                   about.Close()
+                   Assert.False(timer.Enabled)
                End Sub)
     End Sub
 
