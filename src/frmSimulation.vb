@@ -130,6 +130,12 @@ Public Class frmSimulation
         End Try
     End Sub
 
+    Private Sub frmSimulation_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' The timer is not in components, so closing the form would leave a running simulation
+        ' ticking.
+        SimTimer.Dispose()
+    End Sub
+
     Private Sub frmSimulation_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim p As Reflection.PropertyInfo
         ' DoubleBuffered is protected on Panel, so it is set through reflection to reduce flicker
@@ -148,10 +154,10 @@ Public Class frmSimulation
     Private Sub pnl_PaintPipes(sender As Object, e As PaintEventArgs)
         Dim pnl = CType(sender, Panel)
 
-        ' gather and sort the PictureBoxes in true layout order
+        ' gather and sort the PictureBoxes in true layout order (odd rows run right to left)
         Dim boxes = pnl.Controls.OfType(Of PictureBox)() _
         .OrderBy(Function(pb) pb.Top) _
-        .ThenBy(Function(pb) pb.Left) _
+        .ThenBy(Function(pb) If(CInt((pb.Top - 20) / 130) Mod 2 = 0, pb.Left, -pb.Left)) _
         .ToList()
         ' With fewer than two blocks there is nothing to connect.
         If boxes.Count < 2 Then Exit Sub
@@ -166,8 +172,8 @@ Public Class frmSimulation
             Dim b2 = boxes(idx + 1)
 
             ' figure out row & column
-            Dim r1 = CInt((b1.Top - 20) / 70)         ' topMargin=20, verticalSpacing=70
-            Dim r2 = CInt((b2.Top - 20) / 70)
+            Dim r1 = CInt((b1.Top - 20) / 130)        ' topMargin=20, row pitch=BlockHeight+verticalSpacing=130
+            Dim r2 = CInt((b2.Top - 20) / 130)
             Dim isEvenRow = (r1 Mod 2 = 0)
 
             ' endpoints (flip left/right on odd rows)
@@ -494,7 +500,7 @@ Public Class frmSimulation
                 Dim unit = TryCast(pb.Tag, UnitProps)
                 If unit Is Nothing Or unit.UnitStep = 1 Or unit.UnitStep = Form1.blocks.Count Then Continue For
 
-                Dim rawUnits = Math.Ceiling(AnnualProductionVolume / unit.EquipmentThroughput / AvailableHours)
+                Dim rawUnits = Math.Ceiling(AnnualProductionVolume / unit.EquipmentThroughput / AvailableHours / (nudMaxUtilization.Value / 100))
                 If maxUnits < rawUnits Then maxUnits = rawUnits
             Next pb
 
@@ -801,7 +807,12 @@ Public Class frmSimulation
         g.DrawString(label, font, brush, textRect, fmt)
 
         ' With no view chosen, only the name is shown.
-        If Parameter = "" Then Exit Sub
+        If Parameter = "" Then
+            font.Dispose()
+            fmt.Dispose()
+            brush.Dispose()
+            Exit Sub
+        End If
 
         ' Draw the overlay according to the chosen parameter.
         Select Case Parameter
@@ -834,6 +845,9 @@ Public Class frmSimulation
 
         textRect = New Rectangle(0, 80, pic.Width, 20)
         g.DrawString(label, font, brush, textRect, fmt)
+        font.Dispose()
+        fmt.Dispose()
+        brush.Dispose()
 
     End Sub
 
@@ -964,8 +978,12 @@ Public Class frmSimulation
             Dim rect As New Rectangle(0, 80, pb.Width, 20)
             Dim text As String = $"{Math.Round(utilization, 0)}% (x{numUnits})"
 
-            g.FillRectangle(New SolidBrush(pb.BackColor), rect)
+            Using fill As New SolidBrush(pb.BackColor)
+                g.FillRectangle(fill, rect)
+            End Using
             g.DrawString(text, font, Brushes.Black, rect, fmt)
+            font.Dispose()
+            fmt.Dispose()
         End Using
     End Sub
 

@@ -110,6 +110,7 @@ Public Class WindowTests
     Public Sub DashboardColoursBlocksAndRunsCounter()
         Ui.Run(Sub()
                    Dim f = BuildProject()
+                   Dim timer As System.Windows.Forms.Timer = Nothing
                    Drive(Of frmSimulation)(f, "ToolStripSimulation_Click", Sub(w)
                                                                                 Dim pbs = w.pnlBottom.Controls.OfType(Of PictureBox)().ToList()
                                                                                 w.rdbkWhr.Checked = True
@@ -127,7 +128,20 @@ Public Class WindowTests
                                                                                 Assert.Equal(paused, w.simVolume.Value)
                                                                                 w.btnReset.PerformClick()
                                                                                 Assert.Equal(start, w.simVolume.Value)
+                                                                                ' With eleven blocks the second row runs right to left, and its pipes join
+                                                                                ' neighbours only: none crosses the middle of its third block.
+                                                                                For n = 1 To 7 : AddOperation(f, "Mixing") : Next
+                                                                                Invoke(w, "BuildSimulationLayout", w.pnlBottom)
+                                                                                Dim third = w.pnlBottom.Controls.OfType(Of PictureBox)()(10)
+                                                                                Using pipes As New Bitmap(w.pnlBottom.Width, w.pnlBottom.Height)
+                                                                                    w.pnlBottom.DrawToBitmap(pipes, New Rectangle(Point.Empty, pipes.Size))
+                                                                                    Assert.All(Enumerable.Range(third.Top + 40, 20), Sub(y) Assert.Equal(Color.White.ToArgb(), pipes.GetPixel(third.Left + 60, y).ToArgb()))
+                                                                                End Using
+                                                                                ' Closed while running, the simulation stops.
+                                                                                timer = CType(Field(w, "_SimTimer"), System.Windows.Forms.Timer)
+                                                                                w.btnStart.PerformClick()
                                                                             End Sub)
+                   Assert.False(timer.Enabled)
                End Sub)
     End Sub
 
