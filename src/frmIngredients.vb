@@ -345,8 +345,9 @@ Public Class frmIngredients
                 Dim pv = If(cPct.DataType = XLDataType.Number,
                             cPct.GetDouble(),
                             ParseDoubleOrZero(cPct.GetString()))
-                ' The sheet value is treated as a fraction, so 0.25 becomes 25.
-                pv = pv * 100
+                ' A fraction is scaled, so 0.25 becomes 25. Values above 1 and text with a percent
+                ' sign, such as 25 or "25%", are already whole percents.
+                If pv <= 1 AndAlso (cPct.DataType = XLDataType.Number OrElse Not cPct.GetString().Contains("%")) Then pv = pv * 100
                 line.IngredientPercent = pv
               End If
 
@@ -455,9 +456,10 @@ Public Class frmIngredients
             cb.Items.Clear()
             cb.Items.AddRange(headers.Cast(Of Object)().ToArray())
             ' "<None>" is added after the headers, so combo index i is still header i. SetIfFound
-            ' relies on this. Without auto-mapping, every field starts on the first header.
+            ' relies on this. Without auto-mapping, the name starts on the first header and every
+            ' other field on "<None>".
             cb.Items.Add(MAP_NONE)
-            If cb.Items.Count > 0 Then cb.SelectedIndex = 0
+            If cb.Items.Count > 0 Then cb.SelectedIndex = If(cb Is CmbName, 0, cb.Items.Count - 1)
         Next
         If autoMap Then AutoMapHeaders(headers)
     End Sub

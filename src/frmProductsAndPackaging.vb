@@ -286,7 +286,7 @@ Public Class frmProductsAndPackaging
                         Return
                     End If
 
-                    Dim dlg As New ExcelImportDialog5(
+                    Using dlg As New ExcelImportDialog5(
                     sheetNames,
                     "Import Products from Excel",
                     "Product Name:", "Product Number:", "Percent:", "Value ($/ton):", "Comment:"
@@ -406,10 +406,10 @@ Public Class frmProductsAndPackaging
                             Else
                                 pct = ParseDoubleOrZero(cPct.GetString())
                             End If
-                            ' Percent cells are read as fractions and scaled to the 0–100 range
-                            ' the grid shows, so 0.25 becomes 25. Text cells get the same scaling
-                            ' after parsing, so the text "0.25" also becomes 25.
-                            pct = pct * 100.0
+                            ' Fractions are scaled to the 0–100 range the grid shows, so 0.25 and
+                            ' the text "0.25" become 25. Values above 1 and text with a percent
+                            ' sign, such as 25 or "25%", are already whole percents.
+                            If pct <= 1 AndAlso (cPct.DataType = XLDataType.Number OrElse Not cPct.GetString().Contains("%")) Then pct = pct * 100.0
                             pl.Percent = pct
                         End If
 
@@ -437,6 +437,7 @@ Public Class frmProductsAndPackaging
                     ProductsGrid.Refresh()
                     MessageBox.Show($"Imported {added} product line(s) from '{chosenSheetName}'.",
                                 "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End Using
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Excel product import failed: " & ex.Message, "Error",
@@ -462,7 +463,7 @@ Public Class frmProductsAndPackaging
                         Return
                     End If
 
-                    Dim dlg As New ExcelImportDialog5(
+                    Using dlg As New ExcelImportDialog5(
                     sheetNames,
                     "Import Packaging from Excel",
                     "Packaging Name:", "Packaging Number:", "Usage (#/ton):", "Cost ($):", "Comment:")
@@ -583,6 +584,7 @@ Public Class frmProductsAndPackaging
                     PackagingGrid.Refresh()
                     MessageBox.Show($"Imported {added} packaging line(s) from '{chosenSheetName}'.",
                                 "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End Using
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Excel packaging import failed: " & ex.Message, "Error",
@@ -775,9 +777,9 @@ Public Class frmProductsAndPackaging
         End Sub
 
         ''' <summary>
-        ''' Headers are added first and &lt;None&gt; last, so combo index i is header i. Index 0 is
-        ''' selected by default, so every combo starts on the first column until AutoMap finds a
-        ''' better match.
+        ''' Headers are added first and &lt;None&gt; last, so combo index i is header i. The name
+        ''' combo starts on the first column and every other combo on &lt;None&gt; until AutoMap
+        ''' finds a match.
         ''' </summary>
         Public Sub LoadHeaders(headers As IEnumerable(Of String))
             For Each cb In {Cmb1, Cmb2, Cmb3, Cmb4, Cmb5}
@@ -787,7 +789,7 @@ Public Class frmProductsAndPackaging
                 ' Always add None
                 cb.Items.Add(MapNoneText)
                 ' This check always passes, because <None> was just added.
-                If cb.Items.Count > 0 Then cb.SelectedIndex = 0
+                If cb.Items.Count > 0 Then cb.SelectedIndex = If(cb Is Cmb1, 0, cb.Items.Count - 1)
             Next
 
             ' After populating, try to map columns

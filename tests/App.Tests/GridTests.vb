@@ -185,17 +185,25 @@ Public Class GridTests
     Public Sub IngredientsImportFromExcelAddsLines()
         Ui.Run(Sub()
                    Dim f = StartMain()
-                   Dim path = Workbook({"Name", "Percent", "Cost"}, {"Sugar", 1, 2.5})
+                   Dim path = Workbook({"Name", "Percent", "Cost"}, {"Sugar", 1, 2.5}, {"Salt", 25, 1}, {"Oil", "30%", 3})
                    Answer(Of frmIngredients)(Sub(dlg)
                                                  Import(dlg.btnImportExcel, "ExcelImportDialog", path)
-                                                 AnswerMessageBox()
+                                                 ' The percents total 155, so OK warns before it confirms.
+                                                 Answer(Of Form)(Sub(m)
+                                                                     AnswerMessageBox()
+                                                                     m.DialogResult = DialogResult.OK
+                                                                 End Sub, "MessageBoxForm")
                                                  dlg.btnOK.PerformClick()
                                              End Sub)
                    Invoke(f, "Block_Click", f.blocks(0), EventArgs.Empty)
-                   Dim line = f.ingredientProps.IngredientLine.Single()
+                   Dim line = f.ingredientProps.IngredientLine.First()
                    Assert.Equal("Sugar", line.IngredientName)
                    Assert.Equal(100, line.IngredientPercent)
+                   ' A fraction is scaled to percent; whole percents and "30%" are kept.
+                   Assert.Equal({100.0, 25.0, 30.0}, f.ingredientProps.IngredientLine.Select(Function(l) l.IngredientPercent))
                    Assert.Equal(2.5, line.IngredientCost)
+                   ' The sheet has no number or comment column, so those fields stay unmapped.
+                   Assert.Equal({"", ""}, {line.IngredientNumber & "", line.IngredientComment & ""})
                End Sub)
     End Sub
 
@@ -228,19 +236,26 @@ Public Class GridTests
     Public Sub ProductsAndPackagingImportFromExcelAddLines()
         Ui.Run(Sub()
                    Dim f = StartMain()
-                   Dim products = Workbook({"Product Name", "Percent", "Value"}, {"Bread", 1, 10})
+                   Dim products = Workbook({"Product Name", "Percent", "Value"}, {"Bread", 1, 10}, {"Roll", 25, 5}, {"Bun", "30%", 5})
                    Dim packaging = Workbook({"Name", "Price"}, {"Box", 1.5})
                    Answer(Of frmProductsAndPackaging)(Sub(dlg)
                                                           Import(dlg.btnLoadProductsFromExcel, "ExcelImportDialog5", products)
                                                           Import(dlg.btnLoadPackagingFromExcel, "ExcelImportDialog5", packaging)
-                                                          AnswerMessageBox()
+                                                          ' The percents total 155, so OK warns before it confirms.
+                                                          Answer(Of Form)(Sub(m)
+                                                                              AnswerMessageBox()
+                                                                              m.DialogResult = DialogResult.OK
+                                                                          End Sub, "MessageBoxForm")
                                                           dlg.btnOK.PerformClick()
                                                       End Sub)
                    Invoke(f, "Block_Click", f.blocks.Last(), EventArgs.Empty)
-                   Assert.Equal({"Bread"}, f.productProps.ProductLines.Select(Function(p) p.ProductName))
+                   Assert.Equal({"Bread", "Roll", "Bun"}, f.productProps.ProductLines.Select(Function(p) p.ProductName))
+                   Assert.Equal({100.0, 25.0, 30.0}, f.productProps.ProductLines.Select(Function(p) p.Percent))
                    Assert.Equal(10, f.productProps.ProductLines(0).Value)
+                   Assert.Equal({"", ""}, {f.productProps.ProductLines(0).ProductNumber & "", f.productProps.ProductLines(0).Comment & ""})
                    Assert.Equal({"Box"}, f.packagingProps.PackagingLines.Select(Function(p) p.PackagingName))
                    Assert.Equal(1.5, f.packagingProps.PackagingLines(0).PackagingCost)
+                   Assert.Equal("", f.packagingProps.PackagingLines(0).PackagingNumber & "")
                End Sub)
     End Sub
     <Fact>
