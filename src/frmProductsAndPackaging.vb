@@ -287,156 +287,156 @@ Public Class frmProductsAndPackaging
                     End If
 
                     Using dlg As New ExcelImportDialog5(
-                    sheetNames,
-                    "Import Products from Excel",
-                    "Product Name:", "Product Number:", "Percent:", "Value ($/ton):", "Comment:"
-                )
+                        sheetNames,
+                        "Import Products from Excel",
+                        "Product Name:", "Product Number:", "Percent:", "Value ($/ton):", "Comment:"
+                    )
 
-                    ' The dialog's constructor selects sheet 0 before the handler below is
-                    ' attached, so that first selection never reaches the handler. The headers for
-                    ' the first sheet are therefore loaded here by hand.
-                    Dim firstSheetName As String = sheetNames(0)
-                    Dim firstSheet As IXLWorksheet = wb.Worksheet(firstSheetName)
-                    dlg.LoadHeaders(GetHeaders(firstSheet))
+                        ' The dialog's constructor selects sheet 0 before the handler below is
+                        ' attached, so that first selection never reaches the handler. The headers for
+                        ' the first sheet are therefore loaded here by hand.
+                        Dim firstSheetName As String = sheetNames(0)
+                        Dim firstSheet As IXLWorksheet = wb.Worksheet(firstSheetName)
+                        dlg.LoadHeaders(GetHeaders(firstSheet))
 
-                    ' The handler uses wb, which is only open inside this Using block. That works
-                    ' because ShowDialog is modal and returns before wb is disposed.
-                    AddHandler dlg.CmbSheet.SelectedIndexChanged,
-                    Sub(s, ev)
-                        Dim selectedName = TryCast(dlg.CmbSheet.SelectedItem, String)
-                        If String.IsNullOrWhiteSpace(selectedName) Then
-                            dlg.LoadHeaders(New List(Of String)())
+                        ' The handler uses wb, which is only open inside this Using block. That works
+                        ' because ShowDialog is modal and returns before wb is disposed.
+                        AddHandler dlg.CmbSheet.SelectedIndexChanged,
+                        Sub(s, ev)
+                            Dim selectedName = TryCast(dlg.CmbSheet.SelectedItem, String)
+                            If String.IsNullOrWhiteSpace(selectedName) Then
+                                dlg.LoadHeaders(New List(Of String)())
+                                Return
+                            End If
+                            Dim sheet As IXLWorksheet = wb.Worksheet(selectedName)
+                            dlg.LoadHeaders(GetHeaders(sheet))
+                        End Sub
+
+                        If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+
+                        Dim chosenSheetName As String = TryCast(dlg.CmbSheet.SelectedItem, String)
+                        If String.IsNullOrWhiteSpace(chosenSheetName) Then
+                            MessageBox.Show("Please select a worksheet.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Return
                         End If
-                        Dim sheet As IXLWorksheet = wb.Worksheet(selectedName)
-                        dlg.LoadHeaders(GetHeaders(sheet))
-                    End Sub
+                        Dim ws = wb.Worksheet(chosenSheetName)
 
-                    If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
-
-                    Dim chosenSheetName As String = TryCast(dlg.CmbSheet.SelectedItem, String)
-                    If String.IsNullOrWhiteSpace(chosenSheetName) Then
-                        MessageBox.Show("Please select a worksheet.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        Return
-                    End If
-                    Dim ws = wb.Worksheet(chosenSheetName)
-
-                    Dim headers = GetHeaders(ws)
-                    If headers.Count = 0 Then
-                        MessageBox.Show("No headers found in row 1.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        Return
-                    End If
-
-                    ' header dictionary
-                    Dim hdrMap As Dictionary(Of String, Integer)
-                    ' Header lookup ignores case. Blank headers are skipped, and for duplicate
-                    ' headers the first column wins, so picking either duplicate in a combo maps
-                    ' to the leftmost one. Values are 1-based column numbers.
-                    hdrMap = New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
-                    For idx As Integer = 1 To headers.Count
-                        Dim h = headers(idx - 1)
-                        If h <> "" AndAlso hdrMap.ContainsKey(h) = False Then
-                            hdrMap(h) = idx
-                        End If
-                    Next
-
-                    ' Resolve columns
-                    ' c1 = Name, c2 = Number
-                    Dim c1 As Integer = GetColIndex(dlg.Cmb1.Text, hdrMap)
-                    Dim c2 As Integer = GetColIndex(dlg.Cmb2.Text, hdrMap)
-                    Dim c3 As Integer = GetColIndex(dlg.Cmb3.Text, hdrMap)
-                    Dim c4 As Integer = GetColIndex(dlg.Cmb4.Text, hdrMap)
-                    Dim c5 As Integer = GetColIndex(dlg.Cmb5.Text, hdrMap)
-                    ' Name is the only required mapping. Unmapped optional columns are skipped, so
-                    ' those properties keep whatever a new line starts with.
-                    If c1 < 1 Then
-                        MessageBox.Show("Please map a valid column for Product Name.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        Return
-                    End If
-
-                    ' The data starts on the row after the first used row, which is taken as the
-                    ' header row. With a header in row 2 and the last used row at 10, rows 3 to 10
-                    ' are read.
-                    Dim firstDataRow As IXLRow = ws.FirstRowUsed()
-                    Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
-
-                    Dim startRow As Integer = headerRowNum + 1
-                    Dim lastDataRow As IXLRow = ws.LastRowUsed()
-                    Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
-
-                    If lastRow < startRow Then
-                        MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        Return
-                    End If
-
-                    ' Replacing clears the list only after the sheet, the headers and the name
-                    ' mapping have all passed their checks, so a cancelled or rejected import
-                    ' leaves existing rows untouched. Pending edits are committed first so the
-                    ' clear does not collide with an open cell edit.
-                    If dlg.ChkReplace.Checked Then
-                        Me.Validate()
-                        ProductsGrid.EndEdit()
-                        bsProducts?.EndEdit()
-                        ProductLines.Clear()
-                    End If
-
-                    ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
-                    Dim added As Integer = 0 : ProductsGrid.AllowUserToAddRows = False
-                    For r As Integer = startRow To lastRow
-                        Dim who As String = ws.Cell(r, c1).GetString().Trim()
-                        ' Rows with a blank name are skipped and not counted in the import total.
-                        If who = "" Then Continue For
-
-                        Dim pl As New ProductLine With {
-                            .ProductName = who
-                        }
-
-                        If c2 >= 1 Then
-                            pl.ProductNumber = ws.Cell(r, c2).GetString().Trim()
+                        Dim headers = GetHeaders(ws)
+                        If headers.Count = 0 Then
+                            MessageBox.Show("No headers found in row 1.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            Return
                         End If
 
-                        ' PERCENT (c3)
-                        If c3 >= 1 Then
-                            Dim cPct = ws.Cell(r, c3)
-                            Dim pct As Double
-                            ' Numeric cells are read as numbers. Anything else goes through
-                            ' ParseDoubleOrZero, so unreadable text becomes 0 without any message.
-                            If cPct.DataType = XLDataType.Number Then
-                                pct = cPct.GetDouble()
-                            Else
-                                pct = ParseDoubleOrZero(cPct.GetString())
+                        ' header dictionary
+                        Dim hdrMap As Dictionary(Of String, Integer)
+                        ' Header lookup ignores case. Blank headers are skipped, and for duplicate
+                        ' headers the first column wins, so picking either duplicate in a combo maps
+                        ' to the leftmost one. Values are 1-based column numbers.
+                        hdrMap = New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+                        For idx As Integer = 1 To headers.Count
+                            Dim h = headers(idx - 1)
+                            If h <> "" AndAlso hdrMap.ContainsKey(h) = False Then
+                                hdrMap(h) = idx
                             End If
-                            ' Fractions are scaled to the 0–100 range the grid shows, so 0.25 and
-                            ' the text "0.25" become 25. Values above 1 and text with a percent
-                            ' sign, such as 25 or "25%", are already whole percents.
-                            If pct <= 1 AndAlso (cPct.DataType = XLDataType.Number OrElse Not cPct.GetString().Contains("%")) Then pct = pct * 100.0
-                            pl.Percent = pct
+                        Next
+
+                        ' Resolve columns
+                        ' c1 = Name, c2 = Number
+                        Dim c1 As Integer = GetColIndex(dlg.Cmb1.Text, hdrMap)
+                        Dim c2 As Integer = GetColIndex(dlg.Cmb2.Text, hdrMap)
+                        Dim c3 As Integer = GetColIndex(dlg.Cmb3.Text, hdrMap)
+                        Dim c4 As Integer = GetColIndex(dlg.Cmb4.Text, hdrMap)
+                        Dim c5 As Integer = GetColIndex(dlg.Cmb5.Text, hdrMap)
+                        ' Name is the only required mapping. Unmapped optional columns are skipped, so
+                        ' those properties keep whatever a new line starts with.
+                        If c1 < 1 Then
+                            MessageBox.Show("Please map a valid column for Product Name.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            Return
                         End If
 
-                        ' Value ($/ton) (c4)
-                        If c4 >= 1 Then
-                            Dim cVal = ws.Cell(r, c4)
-                            If cVal.DataType = XLDataType.Number Then
-                                pl.Value = cVal.GetDouble()
-                            Else
-                                pl.Value = ParseDoubleOrZero(cVal.GetString())
+                        ' The data starts on the row after the first used row, which is taken as the
+                        ' header row. With a header in row 2 and the last used row at 10, rows 3 to 10
+                        ' are read.
+                        Dim firstDataRow As IXLRow = ws.FirstRowUsed()
+                        Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
+
+                        Dim startRow As Integer = headerRowNum + 1
+                        Dim lastDataRow As IXLRow = ws.LastRowUsed()
+                        Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
+
+                        If lastRow < startRow Then
+                            MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Return
+                        End If
+
+                        ' Replacing clears the list only after the sheet, the headers and the name
+                        ' mapping have all passed their checks, so a cancelled or rejected import
+                        ' leaves existing rows untouched. Pending edits are committed first so the
+                        ' clear does not collide with an open cell edit.
+                        If dlg.ChkReplace.Checked Then
+                            Me.Validate()
+                            ProductsGrid.EndEdit()
+                            bsProducts?.EndEdit()
+                            ProductLines.Clear()
+                        End If
+
+                        ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
+                        Dim added As Integer = 0 : ProductsGrid.AllowUserToAddRows = False
+                        For r As Integer = startRow To lastRow
+                            Dim who As String = ws.Cell(r, c1).GetString().Trim()
+                            ' Rows with a blank name are skipped and not counted in the import total.
+                            If who = "" Then Continue For
+
+                            Dim pl As New ProductLine With {
+                                .ProductName = who
+                            }
+
+                            If c2 >= 1 Then
+                                pl.ProductNumber = ws.Cell(r, c2).GetString().Trim()
                             End If
-                        End If
+
+                            ' PERCENT (c3)
+                            If c3 >= 1 Then
+                                Dim cPct = ws.Cell(r, c3)
+                                Dim pct As Double
+                                ' Numeric cells are read as numbers. Anything else goes through
+                                ' ParseDoubleOrZero, so unreadable text becomes 0 without any message.
+                                If cPct.DataType = XLDataType.Number Then
+                                    pct = cPct.GetDouble()
+                                Else
+                                    pct = ParseDoubleOrZero(cPct.GetString())
+                                End If
+                                ' Fractions are scaled to the 0–100 range the grid shows, so 0.25 and
+                                ' the text "0.25" become 25. Values above 1 and text with a percent
+                                ' sign, such as 25 or "25%", are already whole percents.
+                                If pct <= 1 AndAlso (cPct.DataType = XLDataType.Number OrElse Not cPct.GetString().Contains("%")) Then pct = pct * 100.0
+                                pl.Percent = pct
+                            End If
+
+                            ' Value ($/ton) (c4)
+                            If c4 >= 1 Then
+                                Dim cVal = ws.Cell(r, c4)
+                                If cVal.DataType = XLDataType.Number Then
+                                    pl.Value = cVal.GetDouble()
+                                Else
+                                    pl.Value = ParseDoubleOrZero(cVal.GetString())
+                                End If
+                            End If
 
 
-                        If c5 >= 1 Then
-                            pl.Comment = ws.Cell(r, c5).GetString().Trim()
-                        End If
+                            If c5 >= 1 Then
+                                pl.Comment = ws.Cell(r, c5).GetString().Trim()
+                            End If
 
-                        ProductLines.Add(pl)
-                        added += 1
-                    Next
+                            ProductLines.Add(pl)
+                            added += 1
+                        Next
 
-                    ' Refresh grid and report
-                    ProductsGrid.AllowUserToAddRows = True : bsProducts.ResetBindings(False)
-                    ProductsGrid.Refresh()
-                    MessageBox.Show($"Imported {added} product line(s) from '{chosenSheetName}'.",
-                                "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        ' Refresh grid and report
+                        ProductsGrid.AllowUserToAddRows = True : bsProducts.ResetBindings(False)
+                        ProductsGrid.Refresh()
+                        MessageBox.Show($"Imported {added} product line(s) from '{chosenSheetName}'.",
+                                    "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End Using
                 End Using
             Catch ex As Exception
@@ -464,126 +464,126 @@ Public Class frmProductsAndPackaging
                     End If
 
                     Using dlg As New ExcelImportDialog5(
-                    sheetNames,
-                    "Import Packaging from Excel",
-                    "Packaging Name:", "Packaging Number:", "Usage (#/ton):", "Cost ($):", "Comment:")
+                        sheetNames,
+                        "Import Packaging from Excel",
+                        "Packaging Name:", "Packaging Number:", "Usage (#/ton):", "Cost ($):", "Comment:")
 
-                    Dim firstSheetName As String = sheetNames(0)
-                    Dim firstSheet As IXLWorksheet = wb.Worksheet(firstSheetName)
-                    dlg.LoadHeaders(GetHeaders(firstSheet))
+                        Dim firstSheetName As String = sheetNames(0)
+                        Dim firstSheet As IXLWorksheet = wb.Worksheet(firstSheetName)
+                        dlg.LoadHeaders(GetHeaders(firstSheet))
 
-                    AddHandler dlg.CmbSheet.SelectedIndexChanged,
-                           Sub(s, ev)
-                               Dim selectedName = TryCast(dlg.CmbSheet.SelectedItem, String)
-                               If String.IsNullOrWhiteSpace(selectedName) Then
-                                   dlg.LoadHeaders(New List(Of String)())
-                                   Return
-                               End If
-                               Dim sheet As IXLWorksheet = wb.Worksheet(selectedName)
-                               dlg.LoadHeaders(GetHeaders(sheet))
-                           End Sub
+                        AddHandler dlg.CmbSheet.SelectedIndexChanged,
+                               Sub(s, ev)
+                                   Dim selectedName = TryCast(dlg.CmbSheet.SelectedItem, String)
+                                   If String.IsNullOrWhiteSpace(selectedName) Then
+                                       dlg.LoadHeaders(New List(Of String)())
+                                       Return
+                                   End If
+                                   Dim sheet As IXLWorksheet = wb.Worksheet(selectedName)
+                                   dlg.LoadHeaders(GetHeaders(sheet))
+                               End Sub
 
-                    If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+                        If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
 
-                    Dim chosenSheetName As String = TryCast(dlg.CmbSheet.SelectedItem, String)
-                    If String.IsNullOrWhiteSpace(chosenSheetName) Then
-                        MessageBox.Show("Please select a worksheet.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        Return
-                    End If
-                    Dim ws = wb.Worksheet(chosenSheetName)
-
-                    Dim headers = GetHeaders(ws)
-                    If headers.Count = 0 Then
-                        MessageBox.Show("No headers found in row 1.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        Return
-                    End If
-
-                    ' header dictionary
-                    Dim hdrMap As Dictionary(Of String, Integer)
-                    hdrMap = New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
-                    For idx As Integer = 1 To headers.Count
-                        Dim h = headers(idx - 1)
-                        If h <> "" AndAlso hdrMap.ContainsKey(h) = False Then
-                            hdrMap(h) = idx
+                        Dim chosenSheetName As String = TryCast(dlg.CmbSheet.SelectedItem, String)
+                        If String.IsNullOrWhiteSpace(chosenSheetName) Then
+                            MessageBox.Show("Please select a worksheet.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            Return
                         End If
-                    Next
+                        Dim ws = wb.Worksheet(chosenSheetName)
 
-                    ' Resolve columns
-                    Dim c1 As Integer = GetColIndex(dlg.Cmb1.Text, hdrMap) 'Material Name
-                    Dim c2 As Integer = GetColIndex(dlg.Cmb2.Text, hdrMap) 'Material Number
-                    Dim c3 As Integer = GetColIndex(dlg.Cmb3.Text, hdrMap) 'Usage (#/ton)
-                    Dim c4 As Integer = GetColIndex(dlg.Cmb4.Text, hdrMap) 'Material Cost ($)
-                    Dim c5 As Integer = GetColIndex(dlg.Cmb5.Text, hdrMap) 'Comment. 
-                    If c1 < 1 Then
-                        MessageBox.Show("Please map a valid column for Packaging Name.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        Return
-                    End If
-
-                    Dim firstDataRow As IXLRow = ws.FirstRowUsed()
-                    Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
-
-                    Dim startRow As Integer = headerRowNum + 1
-                    Dim lastDataRow As IXLRow = ws.LastRowUsed()
-                    Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
-
-                    If lastRow < startRow Then
-                        MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        Return
-                    End If
-
-                    If dlg.ChkReplace.Checked Then
-                        Me.Validate()
-                        PackagingGrid.EndEdit()
-                        bsPackaging?.EndEdit()
-                        PackagingLines.Clear()
-                    End If
-
-                    ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
-                    Dim added As Integer = 0 : PackagingGrid.AllowUserToAddRows = False
-                    For r As Integer = startRow To lastRow
-                        Dim who As String = ws.Cell(r, c1).GetString().Trim()
-                        If who = "" Then Continue For
-
-                        Dim pl As New PackagingLine With {
-                            .PackagingName = who
-                        }
-
-                        If c2 >= 1 Then
-                            pl.PackagingNumber = ws.Cell(r, c2).GetString().Trim()
+                        Dim headers = GetHeaders(ws)
+                        If headers.Count = 0 Then
+                            MessageBox.Show("No headers found in row 1.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            Return
                         End If
 
-                        ' Usage per finished ton (c3)
-                        If c3 >= 1 Then
-                            Dim c = ws.Cell(r, c3)
-                            If c.DataType = XLDataType.Number Then
-                                pl.PackagingUsage = c.GetDouble()
-                            Else
-                                pl.PackagingUsage = ParseDoubleOrZero(c.GetString())
+                        ' header dictionary
+                        Dim hdrMap As Dictionary(Of String, Integer)
+                        hdrMap = New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+                        For idx As Integer = 1 To headers.Count
+                            Dim h = headers(idx - 1)
+                            If h <> "" AndAlso hdrMap.ContainsKey(h) = False Then
+                                hdrMap(h) = idx
                             End If
+                        Next
+
+                        ' Resolve columns
+                        Dim c1 As Integer = GetColIndex(dlg.Cmb1.Text, hdrMap) 'Material Name
+                        Dim c2 As Integer = GetColIndex(dlg.Cmb2.Text, hdrMap) 'Material Number
+                        Dim c3 As Integer = GetColIndex(dlg.Cmb3.Text, hdrMap) 'Usage (#/ton)
+                        Dim c4 As Integer = GetColIndex(dlg.Cmb4.Text, hdrMap) 'Material Cost ($)
+                        Dim c5 As Integer = GetColIndex(dlg.Cmb5.Text, hdrMap) 'Comment. 
+                        If c1 < 1 Then
+                            MessageBox.Show("Please map a valid column for Packaging Name.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            Return
                         End If
 
-                        If c4 >= 1 Then
-                            Dim c = ws.Cell(r, c4)
-                            If c.DataType = XLDataType.Number Then
-                                pl.PackagingCost = c.GetDouble()
-                            Else
-                                pl.PackagingCost = ParseDoubleOrZero(c.GetString())
+                        Dim firstDataRow As IXLRow = ws.FirstRowUsed()
+                        Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
+
+                        Dim startRow As Integer = headerRowNum + 1
+                        Dim lastDataRow As IXLRow = ws.LastRowUsed()
+                        Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
+
+                        If lastRow < startRow Then
+                            MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Return
+                        End If
+
+                        If dlg.ChkReplace.Checked Then
+                            Me.Validate()
+                            PackagingGrid.EndEdit()
+                            bsPackaging?.EndEdit()
+                            PackagingLines.Clear()
+                        End If
+
+                        ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
+                        Dim added As Integer = 0 : PackagingGrid.AllowUserToAddRows = False
+                        For r As Integer = startRow To lastRow
+                            Dim who As String = ws.Cell(r, c1).GetString().Trim()
+                            If who = "" Then Continue For
+
+                            Dim pl As New PackagingLine With {
+                                .PackagingName = who
+                            }
+
+                            If c2 >= 1 Then
+                                pl.PackagingNumber = ws.Cell(r, c2).GetString().Trim()
                             End If
 
-                        End If
-                        If c5 >= 1 Then
-                            pl.PackagingComment = ws.Cell(r, c5).GetString().Trim()
-                        End If
+                            ' Usage per finished ton (c3)
+                            If c3 >= 1 Then
+                                Dim c = ws.Cell(r, c3)
+                                If c.DataType = XLDataType.Number Then
+                                    pl.PackagingUsage = c.GetDouble()
+                                Else
+                                    pl.PackagingUsage = ParseDoubleOrZero(c.GetString())
+                                End If
+                            End If
 
-                        PackagingLines.Add(pl)
-                        added += 1
-                    Next
+                            If c4 >= 1 Then
+                                Dim c = ws.Cell(r, c4)
+                                If c.DataType = XLDataType.Number Then
+                                    pl.PackagingCost = c.GetDouble()
+                                Else
+                                    pl.PackagingCost = ParseDoubleOrZero(c.GetString())
+                                End If
 
-                    ' Refresh grid and report
-                    PackagingGrid.AllowUserToAddRows = True : bsPackaging.ResetBindings(False)
-                    PackagingGrid.Refresh()
-                    MessageBox.Show($"Imported {added} packaging line(s) from '{chosenSheetName}'.",
-                                "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            End If
+                            If c5 >= 1 Then
+                                pl.PackagingComment = ws.Cell(r, c5).GetString().Trim()
+                            End If
+
+                            PackagingLines.Add(pl)
+                            added += 1
+                        Next
+
+                        ' Refresh grid and report
+                        PackagingGrid.AllowUserToAddRows = True : bsPackaging.ResetBindings(False)
+                        PackagingGrid.Refresh()
+                        MessageBox.Show($"Imported {added} packaging line(s) from '{chosenSheetName}'.",
+                                    "Import Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End Using
                 End Using
             Catch ex As Exception
