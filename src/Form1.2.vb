@@ -88,14 +88,18 @@ Partial Public Class Form1
             ' Bold header: Name (Percent, Tons)
             Dim fontName As New Font("Segoe UI", 9, FontStyle.Bold)
             Dim fontNormal As New Font("Segoe UI", 8, FontStyle.Regular)
-            g.DrawString(ranked(i).IngredientName, fontName, Brushes.Black, New RectangleF(rect.X, rect.Y + 5, rect.Width, 20), New StringFormat With {.Alignment = StringAlignment.Center})
+            Dim format As New StringFormat With {.Alignment = StringAlignment.Center}
+            g.DrawString(ranked(i).IngredientName, fontName, Brushes.Black, New RectangleF(rect.X, rect.Y + 5, rect.Width, 20), format)
             ' Percent and tonnage share one rectangle, left- and right-aligned, so they sit on the
             ' same line.
             Dim rectToHoldStringabc As New RectangleF(rect.X + 4, rect.Y + 28, rect.Width - 8, 18)
-            g.DrawString($" {ranked(i).IngredientPercent:0.0}%", fontNormal, Brushes.Black, rectToHoldStringabc, New StringFormat With {.Alignment = StringAlignment.Near})
-            g.DrawString($"{tons:0,0}t", fontNormal, Brushes.Black, rectToHoldStringabc, New StringFormat With {.Alignment = StringAlignment.Far})
+            format.Alignment = StringAlignment.Near
+            g.DrawString($" {ranked(i).IngredientPercent:0.0}%", fontNormal, Brushes.Black, rectToHoldStringabc, format)
+            format.Alignment = StringAlignment.Far
+            g.DrawString($"{tons:0,0}t", fontNormal, Brushes.Black, rectToHoldStringabc, format)
             fontName.Dispose()
             fontNormal.Dispose()
+            format.Dispose()
         Next
     End Sub
 
@@ -220,6 +224,7 @@ Partial Public Class Form1
                 Dim rectLeft As New Rectangle(2, 20, GridStep, 40)
                 Dim leftFormat As New StringFormat With {.Alignment = StringAlignment.Near, .LineAlignment = StringAlignment.Center}
                 g.DrawString(leftValue, font2, brush, rectLeft, leftFormat)
+                leftFormat.Dispose()
             End If
 
 
@@ -229,6 +234,7 @@ Partial Public Class Form1
                 Dim rectRight As New Rectangle(pb.Width - 34, 20, GridStep, 40)
                 Dim rightFormat As New StringFormat With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
                 g.DrawString(rightValue, font2, brush, rectRight, rightFormat)
+                rightFormat.Dispose()
             End If
         End If
         font1.Dispose()
