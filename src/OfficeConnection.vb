@@ -77,9 +77,9 @@ Module OfficeConnection
             presentation = ppt.Presentations.Add()
 
             ' 12 is the PowerPoint blank slide layout, so the slide holds only the picture.
-            Dim nextSlideIndex As Integer = 12
-            Dim pageNum As Integer = 0
-            Dim i As Integer = -1
+            Dim blankLayout As Integer = 12
+            Dim linkToFile As Integer = 0
+            Dim saveWithDocument As Integer = -1
 
             ' Determine slide size
             Dim slideW As Single = CSng(presentation.PageSetup.SlideWidth)
@@ -89,7 +89,7 @@ Module OfficeConnection
             For Each imgPath In images
                 ' Slides.Count + 1 appends each slide after the existing ones, which keeps the
                 ' image order.
-                Dim slide = presentation.Slides.Add(presentation.Slides.Count + 1, nextSlideIndex)
+                Dim slide = presentation.Slides.Add(presentation.Slides.Count + 1, blankLayout)
 
                 ' Calculate scaling so the image fits with a margin and preserves aspect ratio
                 Using bmp As New Bitmap(imgPath)
@@ -116,7 +116,7 @@ Module OfficeConnection
                     Dim top = (slideH - h) / 2.0F
 
                     ' Insert the picture
-                    slide.Shapes.AddPicture(imgPath, pageNum, i, left, top, w, h)
+                    slide.Shapes.AddPicture(imgPath, linkToFile, saveWithDocument, left, top, w, h)
                 End Using
             Next
 
