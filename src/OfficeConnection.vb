@@ -323,7 +323,7 @@ Module OfficeConnection
                     If Double.TryParse(Convert.ToString(v), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, d) Then
                         dr(i) = d
                     Else
-                        dr(i) = CType(DBNull.Value, Object)
+                        dr(i) = DBNull.Value
                     End If
                 Else
                     dr(i) = v.ToString()
