@@ -588,7 +588,7 @@ Public Class frmAnalyzePnL
         Next
     End Sub
 
-    Private Sub dgvCategoryInfo_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPnLInfo.CellClick
+    Private Sub dgvPnLInfo_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPnLInfo.CellClick
         If e.RowIndex >= 0 Then
 
             Dim clickedValue As String = dgvPnLInfo.Rows(e.RowIndex).Cells(0).Value.ToString()
