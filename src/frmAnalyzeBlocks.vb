@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Windows.Forms.DataVisualization.Charting
 
 Public Class frmAnalyzeBlocks
-    Private Sub frmAnalyzeBlock_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmAnalyzeBlocks_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Prohibit column sort by user
         For Each dc As DataGridViewColumn In dgvBlockInfo.Columns
             ' Row order carries meaning: row 0 is the header that returns to the summary, and each
