@@ -197,7 +197,7 @@ Public Class frmAnalyzeBlocks
             ' The series is new and empty, so index always equals the position of the point just
             ' added.
             series.Points.AddXY(index, entry.Value)
-            series.Points(index).AxisLabel = entry.Key.ToString()
+            series.Points(index).AxisLabel = entry.Key
             ' N0 shows grouped digits with no currency sign, e.g. 12345.6 shows as "12,346".
             series.Points(index).Label = entry.Value.ToString("N0")
             index += 1
@@ -280,7 +280,7 @@ Public Class frmAnalyzeBlocks
         ' Ascending order puts the largest category at the top of the bar chart.
         For Each kvp In filteredCategoryData
             series.Points.AddXY(pointIndex, kvp.Value)
-            series.Points(pointIndex).AxisLabel = kvp.Key.ToString()
+            series.Points(pointIndex).AxisLabel = kvp.Key
             series.Points(pointIndex).Label = kvp.Value.ToString("N0")
             pointIndex += 1
         Next
