@@ -38,8 +38,8 @@ Partial Class frmAnalyzeBlocks
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripExcelExport = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripPowerPointExport = New System.Windows.Forms.ToolStripButton()
-        Me.X = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.Y1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colDescription = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colAmount = New System.Windows.Forms.DataGridViewTextBoxColumn()
         CType(Me.dgvBlockInfo, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox2.SuspendLayout()
         Me.GroupBox1.SuspendLayout()
@@ -53,7 +53,7 @@ Partial Class frmAnalyzeBlocks
         Me.dgvBlockInfo.AllowUserToDeleteRows = False
         Me.dgvBlockInfo.AllowUserToResizeRows = False
         Me.dgvBlockInfo.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgvBlockInfo.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.X, Me.Y1})
+        Me.dgvBlockInfo.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colDescription, Me.colAmount})
         Me.dgvBlockInfo.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
         Me.dgvBlockInfo.Location = New System.Drawing.Point(22, 96)
         Me.dgvBlockInfo.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
@@ -164,21 +164,21 @@ Partial Class frmAnalyzeBlocks
         Me.ToolStripPowerPointExport.Text = "PowerPoint Export"
         Me.ToolStripPowerPointExport.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
-        'X
+        'colDescription
         '
-        Me.X.HeaderText = "Description"
-        Me.X.MinimumWidth = 6
-        Me.X.Name = "X"
-        Me.X.ReadOnly = True
-        Me.X.Width = 300
+        Me.colDescription.HeaderText = "Description"
+        Me.colDescription.MinimumWidth = 6
+        Me.colDescription.Name = "colDescription"
+        Me.colDescription.ReadOnly = True
+        Me.colDescription.Width = 300
         '
-        'Y1
+        'colAmount
         '
-        Me.Y1.HeaderText = "Amount ($)"
-        Me.Y1.MinimumWidth = 6
-        Me.Y1.Name = "Y1"
-        Me.Y1.ReadOnly = True
-        Me.Y1.Width = 125
+        Me.colAmount.HeaderText = "Amount ($)"
+        Me.colAmount.MinimumWidth = 6
+        Me.colAmount.Name = "colAmount"
+        Me.colAmount.ReadOnly = True
+        Me.colAmount.Width = 125
         '
         'frmAnalyzeBlocks
         '
@@ -212,6 +212,6 @@ Partial Class frmAnalyzeBlocks
     Friend WithEvents ToolStrip1 As ToolStrip
     Friend WithEvents ToolStripExcelExport As ToolStripButton
     Friend WithEvents ToolStripPowerPointExport As ToolStripButton
-    Friend WithEvents X As DataGridViewTextBoxColumn
-    Friend WithEvents Y1 As DataGridViewTextBoxColumn
+    Friend WithEvents colDescription As DataGridViewTextBoxColumn
+    Friend WithEvents colAmount As DataGridViewTextBoxColumn
 End Class
