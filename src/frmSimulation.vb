@@ -16,13 +16,13 @@ Public Class frmSimulation
     Dim legendMax As Double
     Dim AvailableHours As Double
     Dim AnnualProductionVolume As Double
-    Dim AllowMachingAddition As Boolean = False
+    Dim AllowMachineAddition As Boolean = False
     Private WithEvents SimTimer As New Timer()
     Dim SimRunning As Boolean = False
     Dim SimStepSize As Double = 1.0
     Dim SimInterval As Integer = 100
     Dim InitialAnnualProductionVolume As Double
-    Dim ButtleneckSimRunning As Boolean = False
+    Dim BottleneckSimRunning As Boolean = False
     Private legendGradient As Bitmap
     Private cacheMin As Double
     Private cacheMax As Double
@@ -298,9 +298,9 @@ Public Class frmSimulation
     Private Sub RunVisualization()
         Select Case Parameter
             Case "ProductionHours"
-                rdbProductioHours_CheckedChanged()
+                rdbProductionHours_CheckedChanged()
             Case "ManHours"
-                rdbManHoursHours_CheckedChanged()
+                rdbManHours_CheckedChanged()
             Case "EnergykWhr"
                 rdbkWhr_CheckedChanged()
             Case "OneUtilization"
@@ -318,7 +318,7 @@ Public Class frmSimulation
     ''' Has no parameters so RunVisualization can call it directly. It also fires on uncheck, which
     ''' the Checked test ignores.
     ''' </summary>
-    Private Sub rdbProductioHours_CheckedChanged() Handles rdbProductionHours.CheckedChanged
+    Private Sub rdbProductionHours_CheckedChanged() Handles rdbProductionHours.CheckedChanged
         If rdbProductionHours.Checked Then
 
             Parameter = "ProductionHours"
@@ -364,7 +364,7 @@ Public Class frmSimulation
         End If
     End Sub
 
-    Private Sub rdbManHoursHours_CheckedChanged() Handles rdbManHours.CheckedChanged
+    Private Sub rdbManHours_CheckedChanged() Handles rdbManHours.CheckedChanged
 
         If rdbManHours.Checked Then
             Parameter = "ManHours"
@@ -612,7 +612,7 @@ Public Class frmSimulation
         btnReset.Enabled = True
 
         ' reset live debottlenecking
-        ButtleneckSimRunning = False
+        BottleneckSimRunning = False
         ' Added machine counts in BlockSimData are kept here. Only Run Analysis clears them.
         btnButtleneckSimStart.Enabled = True
 
@@ -626,7 +626,7 @@ Public Class frmSimulation
 
         ' If the user switches to another view during an analysis, the volume keeps rising but
         ' bottleneck checks stop.
-        If Parameter = "MultipleUtilization" And ButtleneckSimRunning Then
+        If Parameter = "MultipleUtilization" And BottleneckSimRunning Then
             UpdateMultipleUtilizationDuringSimulation()
         End If
     End Sub
@@ -792,8 +792,6 @@ Public Class frmSimulation
             g.DrawImage(pic.Image, imageRect)
         End If
 
-        Dim i = Form1.blocks.IndexOf(pic)
-
         ' Draw the block number and label.
         Dim font = New Font("Segoe UI", 9, FontStyle.Bold)
         Dim fmt As New StringFormat With {
@@ -858,7 +856,7 @@ Public Class frmSimulation
     ''' </summary>
     Private Sub btnButtleneckSimStart_Click(sender As Object, e As EventArgs) Handles btnButtleneckSimStart.Click
         btnButtleneckSimStart.Enabled = False
-        ButtleneckSimRunning = True
+        BottleneckSimRunning = True
         InitializeSimData()
         rdbMultipleUtilization.Checked = True  ' Force Option 6 display
         btnStart_Click()
@@ -903,8 +901,7 @@ Public Class frmSimulation
             Dim sim As SimProps = BlockSimData(pb)
             ' Compute new required hours based on the current annual volume
             Dim requiredHours As Double = annualVolume / (unit.EquipmentThroughput * AvailableHours * sim.NumberOfUnits)
-            Dim newUtil As Double = requiredHours * 100
-            sim.Utilization = newUtil
+            sim.Utilization = requiredHours * 100
 
             ' Update the block’s color based on the new utilization percentage.
             pb.BackColor = GetValueColor(sim.Utilization, minUtilization, maxAllowed)
