@@ -18,10 +18,10 @@ Public Class frmInflation
         catColumn.Width = 100
         dgvSelectToModify.Columns.Add(catColumn)
 
-        Dim costColumn As New DataGridViewTextBoxColumn()
-        costColumn.HeaderText = "Item"
-        costColumn.Width = 120
-        dgvSelectToModify.Columns.Add(costColumn)
+        Dim itemColumn As New DataGridViewTextBoxColumn()
+        itemColumn.HeaderText = "Item"
+        itemColumn.Width = 120
+        dgvSelectToModify.Columns.Add(itemColumn)
 
         Dim currentCostColumn As New DataGridViewTextBoxColumn()
         currentCostColumn.HeaderText = "Current Cost /Price ($ / ton of product)"
@@ -82,10 +82,10 @@ Public Class frmInflation
             dgvSensitivity.Columns.Add(col)
         Next
 
-        For pct As Integer = -4 To 4
+        For exponent As Integer = -4 To 4
             ' Rows run from currentVolume/16 to currentVolume*16, doubling each step. For example,
             ' 100 ton gives 6.25, 12.5 … 1600 ton. Volumes are clamped to at least 1 ton.
-            Dim adjustedVolume = currentVolume * (2 ^ pct)
+            Dim adjustedVolume = currentVolume * (2 ^ exponent)
             If adjustedVolume < 1 Then adjustedVolume = 1  ' Prevent 0 or negative
             Dim rIndex = dgvSensitivity.Rows.Add()
             ' The " ton" suffix is stripped again in CalculateSensitivity2D before parsing, so
@@ -111,9 +111,9 @@ Public Class frmInflation
 
     Private Sub CalculateSensitivity2D()
         If dgvSelectToModify.Rows.Count = 0 Then Return
-        Dim targetG As Double = 0
-        Dim Valid = Double.TryParse(nudTarget.Value, targetG)
-        targetG = targetG / 100
+        Dim targetMargin As Double = 0
+        Double.TryParse(nudTarget.Value, targetMargin)
+        targetMargin = targetMargin / 100
         Dim AnnualChanged(8) As Double
         Dim AnnualChangedR(8) As Double
         ' Only indexes 1 to 7 are used, one per year column.
@@ -143,7 +143,7 @@ Public Class frmInflation
         For r = 0 To dgvSensitivity.Rows.Count - 1
             Dim cellValue As String = CStr(dgvSensitivity.Rows(r).Cells(0).Value)
             Dim modVolume As Double
-            If cellValue IsNot Nothing AndAlso Double.TryParse(cellValue.ToString().Replace(" ton", ""), modVolume) Then
+            If cellValue IsNot Nothing AndAlso Double.TryParse(cellValue.Replace(" ton", ""), modVolume) Then
                 ' Run EMFA
                 Form1.CalculateMassBalanceAndPnL(modVolume)
                 Dim rev As Double = GlobalVariables.Revenue
@@ -158,7 +158,7 @@ Public Class frmInflation
                     With dgvSensitivity.Rows(r).Cells(c)
                         .Value = adjMargin
                         .Style.Format = "P1"
-                        .Style.ForeColor = If(adjMargin >= targetG, Color.Green, Color.Red)
+                        .Style.ForeColor = If(adjMargin >= targetMargin, Color.Green, Color.Red)
                     End With
                 Next
             End If
@@ -186,11 +186,11 @@ Public Class frmInflation
         Next
     End Sub
 
-    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripExcelExport.Click
+    Private Sub ToolStripExcelExport_Click(sender As Object, e As EventArgs) Handles ToolStripExcelExport.Click
         OfficeConnection.ExportGridClosedXml(dgvSelectToModify, "Inflation Sensitivity", dgvSensitivity)
     End Sub
 
-    Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripPowerPointExport.Click
+    Private Sub ToolStripPowerPointExport_Click(sender As Object, e As EventArgs) Handles ToolStripPowerPointExport.Click
         OfficeConnection.ExportToPowerPoint("Inflation Sensitivity", dgvSelectToModify, dgvSensitivity, Nothing, Nothing)
     End Sub
 End Class
