@@ -11,11 +11,11 @@ Public Class frmPackSens
         Form1.CalculateMassBalanceAndPnL(baseVolume)
 
         ' Setup UI
-        LoadIngredientsForSensitivity(baseVolume)
+        LoadPackagingForSensitivity(baseVolume)
         SetupSensitivityGrid(baseVolume)
     End Sub
 
-    Private Sub LoadIngredientsForSensitivity(currentVolume As Double)
+    Private Sub LoadPackagingForSensitivity(currentVolume As Double)
         ' This replaces the designer's placeholder columns.
         dgvSelectToModify.Columns.Clear()
         dgvSelectToModify.Rows.Clear()
@@ -142,10 +142,10 @@ Public Class frmPackSens
 
         ' Col 0 is the volume label, so start from Col 1
         For col As Integer = 1 To dgvSensitivity.Columns.Count - 1
-            Dim txt As Double
+            Dim pct As Double
             ' A label such as "-20%" becomes -0.2, and an unparsable label counts as 0%.
-            If Double.TryParse(Replace(CStr(dgvSensitivity.Rows(0).Cells(col).Value), "%", "").Trim(), txt) Then
-                percentChanges.Add(txt / 100.0)
+            If Double.TryParse(Replace(CStr(dgvSensitivity.Rows(0).Cells(col).Value), "%", "").Trim(), pct) Then
+                percentChanges.Add(pct / 100.0)
             Else
                 percentChanges.Add(0)
             End If
@@ -181,7 +181,7 @@ Public Class frmPackSens
             ' Get Volume
             Dim vol As Double = 0
             Dim volStr As String = CStr(dgvSensitivity.Rows(row).Cells(0).Value)
-            If volStr IsNot Nothing AndAlso Double.TryParse(volStr.ToString().Replace(" ton", ""), vol) Then
+            If volStr IsNot Nothing AndAlso Double.TryParse(volStr.Replace(" ton", ""), vol) Then
 
                 ' Update Base Stats for this Volume (Mass Balance & PnL)
                 Form1.CalculateMassBalanceAndPnL(vol)
@@ -193,15 +193,15 @@ Public Class frmPackSens
 
                     ' Calculate New Cost for this Volume & Price Change
                     ' Assumes the selected cost scales linearly with Volume
-                    Dim newPackagingCost As Double = baseCogs - (totalBaseCostPerUnit * vol) + (totalBaseCostPerUnit * vol * pChange)
+                    Dim adjustedCogs As Double = baseCogs - (totalBaseCostPerUnit * vol) + (totalBaseCostPerUnit * vol * pChange)
 
                     ' Calculate Margin
-                    Dim newNI As Double = (rev - newPackagingCost - GlobalVariables.OperatingExpenses - GlobalVariables.Depreciation) / rev
+                    Dim newMargin As Double = (rev - adjustedCogs - GlobalVariables.OperatingExpenses - GlobalVariables.Depreciation) / rev
 
                     Dim c As DataGridViewCell = dgvSensitivity.Rows(row).Cells(priceIdx + 1)
-                    c.Value = newNI
+                    c.Value = newMargin
                     c.Style.Format = "P1"
-                    If newNI >= targetDec Then
+                    If newMargin >= targetDec Then
                         c.Style.ForeColor = Color.Green
                     Else
                         c.Style.ForeColor = Color.Red
@@ -287,7 +287,7 @@ Public Class frmPackSens
         Dim clickedPercent As Double = Val(percentChange)
 
         ' Get the margin value from the clicked cell
-        Dim marginAsPercent As Double = Val(selectedCell.Value)
+        Dim margin As Double = Val(selectedCell.Value)
 
         ' Get selected packaging materials list
         Dim selectedMaterials As New List(Of String)
@@ -313,7 +313,7 @@ Public Class frmPackSens
         Form1.CalculateMassBalanceAndPnL(clickedVolume)
 
         ' Only check for positive operating profit, at base and in the selected cell
-        If GlobalVariables.OperatingProfit <= 0 OrElse marginAsPercent <= 0 Then
+        If GlobalVariables.OperatingProfit <= 0 OrElse margin <= 0 Then
             MessageBox.Show("Scenario cannot be saved because the operating profit is zero or negative." & vbCrLf & "(Economic Modeling is done on positive ROI)", "Invalid Scenario", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return
         End If
@@ -323,7 +323,7 @@ Public Class frmPackSens
         Dim baseOpex As Double = GlobalVariables.OperatingExpenses
 
         ' Derive COGS from the selected margin
-        Dim newCOGS As Double = baseRevenue * (1 - marginAsPercent) - GlobalVariables.OperatingExpenses - GlobalVariables.Depreciation
+        Dim newCOGS As Double = baseRevenue * (1 - margin) - GlobalVariables.OperatingExpenses - GlobalVariables.Depreciation
 
         ' Create unique scenario name with volume and price change
         Dim scenario As New TEAScenario With {
