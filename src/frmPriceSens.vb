@@ -9,13 +9,13 @@ Public Class frmPriceSens
         Form1.CalculateMassBalanceAndPnL(volume)
 
         ' 2. Load Ingredient List (Left Grid)
-        LoadIngredientsForSensitivity(volume)
+        LoadProductsForSensitivity(volume)
 
         ' 3. Setup Sensitivity Grid (Right Grid)
         SetupSensitivityGrid(volume)
     End Sub
 
-    Private Sub LoadIngredientsForSensitivity(currentVolume As Double)
+    Private Sub LoadProductsForSensitivity(currentVolume As Double)
         dgvSelectToModify.Columns.Clear()
         dgvSelectToModify.Rows.Clear()
 
@@ -174,7 +174,7 @@ Public Class frmPriceSens
             Dim volText As String = CStr(dgvSensitivity.Rows(r).Cells(0).Value)
             Dim targetVolume As Double
 
-            If volText IsNot Nothing AndAlso Double.TryParse(volText.ToString().Replace(" ton", ""), targetVolume) Then
+            If volText IsNot Nothing AndAlso Double.TryParse(volText.Replace(" ton", ""), targetVolume) Then
 
                 ' Each row reruns the model at its own volume. After the loop, the shared globals
                 ' hold the last parsed row's volume, not the baseline.
@@ -303,7 +303,7 @@ Public Class frmPriceSens
         For Each row As DataGridViewRow In dgvSelectToModify.Rows
             Dim isSelected As Boolean = False
             ' The lookups by "Select" and "Products" depend on the column names set in
-            ' LoadIngredientsForSensitivity.
+            ' LoadProductsForSensitivity.
             Dim checkCell = row.Cells("Select").Value
             If checkCell IsNot Nothing AndAlso checkCell IsNot DBNull.Value Then
                 isSelected = Convert.ToBoolean(checkCell)
