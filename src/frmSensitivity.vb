@@ -61,22 +61,22 @@ Public Class frmSensitivity
                          .OrderByDescending(Function(item) item.Amount) _
                          .ToList()
 
-            For Each kvp In sortedList
+            For Each expense In sortedList
                 ' For example, 500,000 $/yr over 2,000 t/yr gives 250 $/ton. A volume of 0 gives
                 ' Infinity or NaN, since this is Double division.
-                Dim currentCostPerTon As Double = (kvp.Amount / currentVolume) ' ($/year total)/(t/yr) = $/ton
+                Dim currentCostPerTon As Double = (expense.Amount / currentVolume) ' ($/year total)/(t/yr) = $/ton
                 Dim blockName As String
-                If kvp.BlockNumber.HasValue Then
-                    blockName = $"Block {kvp.BlockNumber}"
+                If expense.BlockNumber.HasValue Then
+                    blockName = $"Block {expense.BlockNumber}"
                 Else
                     blockName = "General"
                 End If
 
 
-                ' Add a row: [CheckBox=False, Ingredient=kvp.Description, CostPerTon, Block]
+                ' Add a row: [CheckBox=False, Ingredient=expense.Description, CostPerTon, Block]
                 dgvSelectToModify.Rows.Add(
                 False,
-                kvp.Description,
+                expense.Description,
                 currentCostPerTon,
                 blockName
             )
@@ -198,7 +198,7 @@ Public Class frmSensitivity
         For r = 1 To dgvSensitivity.Rows.Count - 1
             Dim volumeStr As String = CStr(dgvSensitivity.Rows(r).Cells(0).Value)
             Dim currentVolume As Double
-            If volumeStr IsNot Nothing AndAlso Double.TryParse(volumeStr.ToString().Replace(" ton", ""), currentVolume) Then
+            If volumeStr IsNot Nothing AndAlso Double.TryParse(volumeStr.Replace(" ton", ""), currentVolume) Then
 
                 ' (a) Recompute base P&L at this volume
                 Form1.CalculateMassBalanceAndPnL(currentVolume)
@@ -309,7 +309,7 @@ Public Class frmSensitivity
             priceChangeText = dgvSensitivity.Rows(0).Cells(priceCol).Value.ToString()
         End If
         ' For example, Val("-20%") gives -20, because the percent sign ends the parse.
-        Dim scenario As Double = Val(priceChangeText)
+        Dim costChange As Double = Val(priceChangeText)
         ' This is a fraction, for example 0.234 for 23.4%.
         Dim margin = Val(selectedCell.Value)
 
@@ -357,9 +357,9 @@ Public Class frmSensitivity
 
         ' 4) CREATE AND STORE THE SCENARIO
         Dim newScenario = New TEAScenario With {
-            .Name = $"Ingr Δ{scenario:+0;-0;0}% @ {selectedVolume:N0}t ({Now:HHmmss})",
+            .Name = $"Ingr Δ{costChange:+0;-0;0}% @ {selectedVolume:N0}t ({Now:HHmmss})",
             .SourceForm = "AnalyzeIngredients",
-            .Description = $"{selectedVolume:N0} t/yr | {scenario:+0;-0;0}% change in {ChangeInIngredients}",
+            .Description = $"{selectedVolume:N0} t/yr | {costChange:+0;-0;0}% change in {ChangeInIngredients}",
             .Revenue = GlobalVariables.Revenue,
             .COGS = currentCOGS,
             .OPEX = GlobalVariables.OperatingExpenses,
