@@ -27,7 +27,7 @@ Partial Class frmSimulation
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
         Me.pnlLegend = New System.Windows.Forms.Panel()
         Me.GroupBox5 = New System.Windows.Forms.GroupBox()
-        Me.btnButtleneckSimStart = New System.Windows.Forms.Button()
+        Me.btnBottleneckSimStart = New System.Windows.Forms.Button()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.GroupBox4 = New System.Windows.Forms.GroupBox()
         Me.Label2 = New System.Windows.Forms.Label()
@@ -109,7 +109,7 @@ Partial Class frmSimulation
         '
         'GroupBox5
         '
-        Me.GroupBox5.Controls.Add(Me.btnButtleneckSimStart)
+        Me.GroupBox5.Controls.Add(Me.btnBottleneckSimStart)
         Me.GroupBox5.Controls.Add(Me.Label4)
         Me.GroupBox5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.GroupBox5.Location = New System.Drawing.Point(1497, 15)
@@ -121,16 +121,16 @@ Partial Class frmSimulation
         Me.GroupBox5.TabStop = False
         Me.GroupBox5.Text = "Live bottleneck analyzer"
         '
-        'btnButtleneckSimStart
+        'btnBottleneckSimStart
         '
-        Me.btnButtleneckSimStart.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.btnButtleneckSimStart.Location = New System.Drawing.Point(51, 154)
-        Me.btnButtleneckSimStart.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.btnButtleneckSimStart.Name = "btnButtleneckSimStart"
-        Me.btnButtleneckSimStart.Size = New System.Drawing.Size(256, 45)
-        Me.btnButtleneckSimStart.TabIndex = 0
-        Me.btnButtleneckSimStart.Text = "Run Analysis"
-        Me.btnButtleneckSimStart.UseVisualStyleBackColor = True
+        Me.btnBottleneckSimStart.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnBottleneckSimStart.Location = New System.Drawing.Point(51, 154)
+        Me.btnBottleneckSimStart.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.btnBottleneckSimStart.Name = "btnBottleneckSimStart"
+        Me.btnBottleneckSimStart.Size = New System.Drawing.Size(256, 45)
+        Me.btnBottleneckSimStart.TabIndex = 0
+        Me.btnBottleneckSimStart.Text = "Run Analysis"
+        Me.btnBottleneckSimStart.UseVisualStyleBackColor = True
         '
         'Label4
         '
@@ -528,7 +528,7 @@ Partial Class frmSimulation
     Friend WithEvents simVolume As NumericUpDown
     Friend WithEvents lblVolume As Label
     Friend WithEvents GroupBox5 As GroupBox
-    Friend WithEvents btnButtleneckSimStart As Button
+    Friend WithEvents btnBottleneckSimStart As Button
     Friend WithEvents Label1 As Label
     Friend WithEvents nudMaxUtilization As NumericUpDown
     Friend WithEvents Label3 As Label

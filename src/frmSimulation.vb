@@ -614,7 +614,7 @@ Public Class frmSimulation
         ' reset live debottlenecking
         BottleneckSimRunning = False
         ' Added machine counts in BlockSimData are kept here. Only Run Analysis clears them.
-        btnButtleneckSimStart.Enabled = True
+        btnBottleneckSimStart.Enabled = True
 
     End Sub
 
@@ -854,8 +854,8 @@ Public Class frmSimulation
     ''' rdbMultipleUtilization_CheckedChanged, which reads BlockSimData. If the button is already
     ''' checked, no event fires.
     ''' </summary>
-    Private Sub btnButtleneckSimStart_Click(sender As Object, e As EventArgs) Handles btnButtleneckSimStart.Click
-        btnButtleneckSimStart.Enabled = False
+    Private Sub btnBottleneckSimStart_Click(sender As Object, e As EventArgs) Handles btnBottleneckSimStart.Click
+        btnBottleneckSimStart.Enabled = False
         BottleneckSimRunning = True
         InitializeSimData()
         rdbMultipleUtilization.Checked = True  ' Force Option 6 display
