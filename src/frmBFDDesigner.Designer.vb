@@ -42,7 +42,7 @@ Partial Class frmBFDDesigner
         btnExit = New Button()
         btnSaveExit = New Button()
         btnFinance = New Button()
-        btnSceince = New Button()
+        btnScience = New Button()
         btnIndustrial = New Button()
         btnProcess = New Button()
         cmbSecond = New ComboBox()
@@ -248,7 +248,7 @@ Partial Class frmBFDDesigner
         GroupBox2.Controls.Add(btnExit)
         GroupBox2.Controls.Add(btnSaveExit)
         GroupBox2.Controls.Add(btnFinance)
-        GroupBox2.Controls.Add(btnSceince)
+        GroupBox2.Controls.Add(btnScience)
         GroupBox2.Controls.Add(btnIndustrial)
         GroupBox2.Controls.Add(btnProcess)
         GroupBox2.Controls.Add(cmbSecond)
@@ -297,14 +297,14 @@ Partial Class frmBFDDesigner
         btnFinance.Text = "Finance"
         btnFinance.UseVisualStyleBackColor = True
         ' 
-        ' btnSceince
+        ' btnScience
         ' 
-        btnSceince.Location = New Point(12, 464)
-        btnSceince.Name = "btnSceince"
-        btnSceince.Size = New Size(291, 31)
-        btnSceince.TabIndex = 2
-        btnSceince.Text = "Science / Chemical"
-        btnSceince.UseVisualStyleBackColor = True
+        btnScience.Location = New Point(12, 464)
+        btnScience.Name = "btnScience"
+        btnScience.Size = New Size(291, 31)
+        btnScience.TabIndex = 2
+        btnScience.Text = "Science / Chemical"
+        btnScience.UseVisualStyleBackColor = True
         ' 
         ' btnIndustrial
         ' 
@@ -471,7 +471,7 @@ Partial Class frmBFDDesigner
     Friend WithEvents Label8 As Label
     Friend WithEvents cmbArrows As ComboBox
     Friend WithEvents btnFinance As Button
-    Friend WithEvents btnSceince As Button
+    Friend WithEvents btnScience As Button
     Friend WithEvents btnIndustrial As Button
     Friend WithEvents btnProcess As Button
     Friend WithEvents cmbSecond As ComboBox
