@@ -430,7 +430,7 @@ Public Class frmAnalyzeEquipment
         TryLoadImage(txtImage4, pcbEquip4)
     End Sub
 
-    Private Sub btnCalc_Click(sender As Object, e As EventArgs) Handles ToolStripCalc.Click
+    Private Sub ToolStripCalc_Click(sender As Object, e As EventArgs) Handles ToolStripCalc.Click
         ' All four alternatives are filled before any highlighting, because MinGreen compares
         ' across the four columns of a band.
         For i As Integer = 1 To 4
@@ -588,7 +588,7 @@ availableHours > 0 And capacity > 0 Then
         lblHours.Text = Math.Round(nudDays.Value * NudShifts.Value * 8 * nudUtilization.Value / 100, 0).ToString()
     End Sub
 
-    Private Sub btnAIHelper_Click(sender As Object, e As EventArgs) Handles ToolStripAIAnalytics.Click
+    Private Sub ToolStripAIAnalytics_Click(sender As Object, e As EventArgs) Handles ToolStripAIAnalytics.Click
         Dim csvData As String = GetSensitivityCSV()
         Dim insightsForm As New frmAIInsights(csvData)
         insightsForm.Show()
@@ -796,7 +796,7 @@ availableHours > 0 And capacity > 0 Then
         Next
     End Sub
 
-    Private Sub ToolStripSwap_Click(altNo As Integer)
+    Private Sub SwapAlt1With(altNo As Integer)
         Try
             ' Get groups
             Dim alt1 = GetAltGroup(1)
@@ -820,15 +820,15 @@ availableHours > 0 And capacity > 0 Then
     End Sub
 
     Private Sub SwapWithAlt2ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SwapWithAlt2ToolStripMenuItem.Click
-        ToolStripSwap_Click(2)
+        SwapAlt1With(2)
     End Sub
 
     Private Sub SwapWithAlt3ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SwapWithAlt3ToolStripMenuItem.Click
-        ToolStripSwap_Click(3)
+        SwapAlt1With(3)
     End Sub
 
     Private Sub SwapWithAlt4ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SwapWithAlt4ToolStripMenuItem.Click
-        ToolStripSwap_Click(4)
+        SwapAlt1With(4)
     End Sub
 
     Private Sub ToolStripExcelExport_Click(sender As Object, e As EventArgs) Handles ToolStripExcelExport.Click
@@ -841,7 +841,7 @@ availableHours > 0 And capacity > 0 Then
         OfficeConnection.ExportToPowerPoint("Equipment Alternatives Copms", dgvSensitivity, Nothing, Nothing, Nothing)
     End Sub
 
-    Private Sub btOK_Click(sender As Object, e As EventArgs) Handles ToolStripCloseSave.Click
+    Private Sub ToolStripCloseSave_Click(sender As Object, e As EventArgs) Handles ToolStripCloseSave.Click
         Validate()
         ' These commit any pending grid edit before Alt 1 is saved. The closing handler then
         ' writes Alt 2–4.
@@ -864,7 +864,7 @@ availableHours > 0 And capacity > 0 Then
         Close()
     End Sub
 
-    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles ToolStripCloseNoSave.Click
+    Private Sub ToolStripCloseNoSave_Click(sender As Object, e As EventArgs) Handles ToolStripCloseNoSave.Click
         DialogResult = DialogResult.Cancel
         Close()
     End Sub
