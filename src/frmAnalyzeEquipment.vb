@@ -134,20 +134,20 @@ Public Class frmAnalyzeEquipment
         Next
 
         ' --- Volume rows: 1/16x to 16x, doubling each step ---
-        Dim currentVolume1 As Double
+        Dim rowVolume As Double
         For i As Integer = -4 To 4
             ' There are nine rows, from 1/16 to 16 times the current volume. Example: 100 gives
             ' 6.25, 12.5, 25, 50, 100, 200, 400, 800 and 1,600.
-            currentVolume1 = currentVolume * (2 ^ i)
+            rowVolume = currentVolume * (2 ^ i)
 
             ' Small volumes are clamped to 1, so 10 ton yields 1 in its first rows (10/16 = 0.625
             ' becomes 1) and several rows can repeat.
-            If currentVolume1 < 1 Then currentVolume1 = 1  ' Avoid zero/negative values
+            If rowVolume < 1 Then rowVolume = 1  ' Avoid zero/negative values
 
             Dim rowIndex As Integer = dgvSensitivity.Rows.Add()
             ' The " ton" suffix is stripped again by CalcUnits and AnalyzeCategory before parsing,
             ' so the format and suffix must stay in step with them.
-            dgvSensitivity.Rows(rowIndex).Cells(0).Value = currentVolume1.ToString("#.##") & " ton"
+            dgvSensitivity.Rows(rowIndex).Cells(0).Value = rowVolume.ToString("#.##") & " ton"
         Next
 
         ' --- Column Settings: Width + Alignment ---
@@ -297,14 +297,14 @@ Public Class frmAnalyzeEquipment
         End If
     End Sub
 
-    Private Sub UploadImage(filePath As String, pbc As PictureBox)
+    Private Sub UploadImage(filePath As String, pcb As PictureBox)
         Try
             ' If the path doesn't exist the picture box is left as it is; callers clear it
             ' beforehand.
             If File.Exists(filePath) Then
-                If pbc.Image IsNot Nothing Then pbc.Image.Dispose()
-                pbc.Image = Image.FromFile(filePath)
-                pbc.SizeMode = PictureBoxSizeMode.Zoom
+                If pcb.Image IsNot Nothing Then pcb.Image.Dispose()
+                pcb.Image = Image.FromFile(filePath)
+                pcb.SizeMode = PictureBoxSizeMode.Zoom
             End If
         Catch ex As Exception
         End Try
