@@ -258,7 +258,7 @@ Public Class frmAnalyzeEquipment
             ' keep files open.
             ClearEquipmentImages()
 
-            ' ✅ Pull from DataGrid
+            ' Pull from DataGrid
             Dim rowsForThisBlock = dgvEquipmentAlternatives.Rows.Cast(Of DataGridViewRow)() _
                         .Where(Function(r) Not r.IsNewRow AndAlso r.Cells("clmBlock").Value IsNot Nothing AndAlso r.Cells("clmBlock").Value.ToString() = CurrentBlock.ToString()).ToList()
 
@@ -465,7 +465,7 @@ Public Class frmAnalyzeEquipment
             Dim cellValue As String = CStr(dgvSensitivity.Rows(rowIndex).Cells(0).Value)
             ' A row is skipped when the volume text won't parse or when hours or capacity are not
             ' positive; that alternative's cells in that row then keep whatever they held before.
-            If cellValue IsNot Nothing AndAlso Double.TryParse(cellValue.ToString().Replace(" ton", ""), rowVolume) AndAlso
+            If cellValue IsNot Nothing AndAlso Double.TryParse(cellValue.Replace(" ton", ""), rowVolume) AndAlso
 availableHours > 0 And capacity > 0 Then
                 ' Calculate required machines
                 units = rowVolume / capacity
@@ -490,7 +490,7 @@ availableHours > 0 And capacity > 0 Then
                 ' Fully-loaded cost adds a tenth of the investment to the running expenses, so
                 ' 500,000 invested adds 50,000 a year.
                 expenses += investment / 10
-                dgvSensitivity.Rows(rowIndex).Cells(EqNum + 12).Value = (expenses).ToString("#,#")
+                dgvSensitivity.Rows(rowIndex).Cells(EqNum + 12).Value = expenses.ToString("#,#")
             End If
         Next
 
