@@ -125,9 +125,6 @@ Public Class frmProcessProps
         ThisProcessProps.FacilityOverheadPercent = ParseDoubleOrZero(txtFacilityOverheadPercent)
         ThisProcessProps.FacilityRent = ParseDoubleOrZero(txtFacilityRent)
         ThisProcessProps.OtherInvestment = ParseDoubleOrZero(txtOtherInvestment)
-        ThisProcessProps.FootSingle = rdbFootSingle.Checked
-        ThisProcessProps.FootBlock = rdbFootBlock.Checked
-        ThisProcessProps.FootBlock = rdbFootBlock.Checked
         ThisProcessProps.StartupScheduledHours = ParseDoubleOrZero(txtStartupScheduledHours)
         ThisProcessProps.StartupShutdownHours = ParseDoubleOrZero(txtStartupShutdownHours)
         ThisProcessProps.MaterialLossPercent = ParseDoubleOrZero(txtMaterialLossPercent)
