@@ -134,20 +134,20 @@ Public Class frmAnalyzeEquipment
         Next
 
         ' --- Volume rows: 1/16x to 16x, doubling each step ---
-        Dim currentVolume1 As Double
+        Dim rowVolume As Double
         For i As Integer = -4 To 4
             ' There are nine rows, from 1/16 to 16 times the current volume. Example: 100 gives
             ' 6.25, 12.5, 25, 50, 100, 200, 400, 800 and 1,600.
-            currentVolume1 = currentVolume * (2 ^ i)
+            rowVolume = currentVolume * (2 ^ i)
 
             ' Small volumes are clamped to 1, so 10 ton yields 1 in its first rows (10/16 = 0.625
             ' becomes 1) and several rows can repeat.
-            If currentVolume1 < 1 Then currentVolume1 = 1  ' Avoid zero/negative values
+            If rowVolume < 1 Then rowVolume = 1  ' Avoid zero/negative values
 
             Dim rowIndex As Integer = dgvSensitivity.Rows.Add()
             ' The " ton" suffix is stripped again by CalcUnits and AnalyzeCategory before parsing,
             ' so the format and suffix must stay in step with them.
-            dgvSensitivity.Rows(rowIndex).Cells(0).Value = currentVolume1.ToString("#.##") & " ton"
+            dgvSensitivity.Rows(rowIndex).Cells(0).Value = rowVolume.ToString("#.##") & " ton"
         Next
 
         ' --- Column Settings: Width + Alignment ---
@@ -258,7 +258,7 @@ Public Class frmAnalyzeEquipment
             ' keep files open.
             ClearEquipmentImages()
 
-            ' ✅ Pull from DataGrid
+            ' Pull from DataGrid
             Dim rowsForThisBlock = dgvEquipmentAlternatives.Rows.Cast(Of DataGridViewRow)() _
                         .Where(Function(r) Not r.IsNewRow AndAlso r.Cells("clmBlock").Value IsNot Nothing AndAlso r.Cells("clmBlock").Value.ToString() = CurrentBlock.ToString()).ToList()
 
@@ -297,14 +297,14 @@ Public Class frmAnalyzeEquipment
         End If
     End Sub
 
-    Private Sub UploadImage(filePath As String, pbc As PictureBox)
+    Private Sub UploadImage(filePath As String, pcb As PictureBox)
         Try
             ' If the path doesn't exist the picture box is left as it is; callers clear it
             ' beforehand.
             If File.Exists(filePath) Then
-                If pbc.Image IsNot Nothing Then pbc.Image.Dispose()
-                pbc.Image = Image.FromFile(filePath)
-                pbc.SizeMode = PictureBoxSizeMode.Zoom
+                If pcb.Image IsNot Nothing Then pcb.Image.Dispose()
+                pcb.Image = Image.FromFile(filePath)
+                pcb.SizeMode = PictureBoxSizeMode.Zoom
             End If
         Catch ex As Exception
         End Try
@@ -430,7 +430,7 @@ Public Class frmAnalyzeEquipment
         TryLoadImage(txtImage4, pcbEquip4)
     End Sub
 
-    Private Sub btnCalc_Click(sender As Object, e As EventArgs) Handles ToolStripCalc.Click
+    Private Sub ToolStripCalc_Click(sender As Object, e As EventArgs) Handles ToolStripCalc.Click
         ' All four alternatives are filled before any highlighting, because MinGreen compares
         ' across the four columns of a band.
         For i As Integer = 1 To 4
@@ -465,7 +465,7 @@ Public Class frmAnalyzeEquipment
             Dim cellValue As String = CStr(dgvSensitivity.Rows(rowIndex).Cells(0).Value)
             ' A row is skipped when the volume text won't parse or when hours or capacity are not
             ' positive; that alternative's cells in that row then keep whatever they held before.
-            If cellValue IsNot Nothing AndAlso Double.TryParse(cellValue.ToString().Replace(" ton", ""), rowVolume) AndAlso
+            If cellValue IsNot Nothing AndAlso Double.TryParse(cellValue.Replace(" ton", ""), rowVolume) AndAlso
 availableHours > 0 And capacity > 0 Then
                 ' Calculate required machines
                 units = rowVolume / capacity
@@ -490,7 +490,7 @@ availableHours > 0 And capacity > 0 Then
                 ' Fully-loaded cost adds a tenth of the investment to the running expenses, so
                 ' 500,000 invested adds 50,000 a year.
                 expenses += investment / 10
-                dgvSensitivity.Rows(rowIndex).Cells(EqNum + 12).Value = (expenses).ToString("#,#")
+                dgvSensitivity.Rows(rowIndex).Cells(EqNum + 12).Value = expenses.ToString("#,#")
             End If
         Next
 
@@ -588,7 +588,7 @@ availableHours > 0 And capacity > 0 Then
         lblHours.Text = Math.Round(nudDays.Value * NudShifts.Value * 8 * nudUtilization.Value / 100, 0).ToString()
     End Sub
 
-    Private Sub btnAIHelper_Click(sender As Object, e As EventArgs) Handles ToolStripAIAnalytics.Click
+    Private Sub ToolStripAIAnalytics_Click(sender As Object, e As EventArgs) Handles ToolStripAIAnalytics.Click
         Dim csvData As String = GetSensitivityCSV()
         Dim insightsForm As New frmAIInsights(csvData)
         insightsForm.Show()
@@ -796,7 +796,7 @@ availableHours > 0 And capacity > 0 Then
         Next
     End Sub
 
-    Private Sub ToolStripSwap_Click(altNo As Integer)
+    Private Sub SwapAlt1With(altNo As Integer)
         Try
             ' Get groups
             Dim alt1 = GetAltGroup(1)
@@ -820,15 +820,15 @@ availableHours > 0 And capacity > 0 Then
     End Sub
 
     Private Sub SwapWithAlt2ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SwapWithAlt2ToolStripMenuItem.Click
-        ToolStripSwap_Click(2)
+        SwapAlt1With(2)
     End Sub
 
     Private Sub SwapWithAlt3ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SwapWithAlt3ToolStripMenuItem.Click
-        ToolStripSwap_Click(3)
+        SwapAlt1With(3)
     End Sub
 
     Private Sub SwapWithAlt4ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SwapWithAlt4ToolStripMenuItem.Click
-        ToolStripSwap_Click(4)
+        SwapAlt1With(4)
     End Sub
 
     Private Sub ToolStripExcelExport_Click(sender As Object, e As EventArgs) Handles ToolStripExcelExport.Click
@@ -841,7 +841,7 @@ availableHours > 0 And capacity > 0 Then
         OfficeConnection.ExportToPowerPoint("Equipment Alternatives Copms", dgvSensitivity, Nothing, Nothing, Nothing)
     End Sub
 
-    Private Sub btOK_Click(sender As Object, e As EventArgs) Handles ToolStripCloseSave.Click
+    Private Sub ToolStripCloseSave_Click(sender As Object, e As EventArgs) Handles ToolStripCloseSave.Click
         Validate()
         ' These commit any pending grid edit before Alt 1 is saved. The closing handler then
         ' writes Alt 2–4.
@@ -864,7 +864,7 @@ availableHours > 0 And capacity > 0 Then
         Close()
     End Sub
 
-    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles ToolStripCloseNoSave.Click
+    Private Sub ToolStripCloseNoSave_Click(sender As Object, e As EventArgs) Handles ToolStripCloseNoSave.Click
         DialogResult = DialogResult.Cancel
         Close()
     End Sub
