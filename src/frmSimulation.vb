@@ -357,7 +357,7 @@ Public Class frmSimulation
 
             ' --- update the legend display ---
             legendTitle = "Production Hours"
-            legendUnit = ""       ' per your request, no units
+            legendUnit = ""       ' no units
             legendMin = minValue
             legendMax = maxValue
             pnlLegend.Invalidate()   ' force a repaint of the legend
@@ -395,7 +395,7 @@ Public Class frmSimulation
 
             ' --- update the legend display ---
             legendTitle = "Man-Hours"
-            legendUnit = ""       ' per your request, no units
+            legendUnit = ""       ' no units
             legendMin = minValue
             legendMax = maxValue
             pnlLegend.Invalidate()   ' force a repaint of the legend
@@ -440,7 +440,7 @@ Public Class frmSimulation
 
             ' --- update the legend display ---
             legendTitle = "Energy (kWhr)"
-            legendUnit = ""       ' per your request, no units
+            legendUnit = ""       ' no units
             legendMin = minValue
             legendMax = maxValue
             pnlLegend.Invalidate()   ' force a repaint of the legend
@@ -479,7 +479,7 @@ Public Class frmSimulation
 
             ' --- update the legend display ---
             legendTitle = "Utilization (%)"
-            legendUnit = ""       ' per your request, no units
+            legendUnit = ""       ' no units
             legendMin = minValue
             legendMax = maxValue
             pnlLegend.Invalidate()   ' force a repaint of the legend
@@ -523,7 +523,7 @@ Public Class frmSimulation
 
             ' --- update the legend display ---
             legendTitle = "Number of units needed"
-            legendUnit = ""       ' per your request, no units
+            legendUnit = ""       ' no units
             legendMin = minValue
             legendMax = maxValue
             pnlLegend.Invalidate()   ' force a repaint of the legend
