@@ -4,7 +4,7 @@ Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 
 Public Class frmAbout
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmAbout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim ver As FileVersionInfo
         ' Labels come from the running file's version resource, and a field it lacks leaves its
         ' label blank.
@@ -41,16 +41,16 @@ Public Class frmAbout
         Process.Start("mailto:support@yourcompany.com")
     End Sub
 
-    Private inte As Double = 0.0
+    Private animTime As Double = 0.0
     Private WithEvents Timer1 As New Timer()
     Private buffer As Bitmap
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' Phys
-        inte += 0.043
+        animTime += 0.043
         ' 22/7 stands in for pi, so phase grows by 0.043 × 66/7 ≈ 0.405 radians per tick, about
         ' 8.1 radians a second at 50 ms ticks.
-        Dim phase = inte * (3 * 22 / 7)
+        Dim phase = animTime * (3 * 22 / 7)
 
         ' Graph
         Using g As Graphics = Graphics.FromImage(buffer)
