@@ -703,7 +703,7 @@ Public Class frmInvestorHub
         cell.Value = d   ' store as Double; the grid already sets N0 formatting
     End Sub
 
-    Private Sub txtBeginningCash_TextChanged(sender As Object, e As EventArgs) _
+    Private Sub txtFundRaising_TextChanged(sender As Object, e As EventArgs) _
     Handles txtFundRaising.TextChanged
         ' Also fires while InitializeComponent sets the text, before the grid has columns.
         If dgvCashflow.Columns.Count = 0 Then Exit Sub
@@ -908,7 +908,7 @@ Public Class frmInvestorHub
 
 
     Private Sub btnRunMC_Click(sender As Object, e As EventArgs) Handles btnRunMC.Click
-        RunMonteCarlo_Click()
+        RunMonteCarlo()
     End Sub
 
     ''' <summary>
@@ -947,7 +947,7 @@ Public Class frmInvestorHub
                         MessageBoxIcon.Information)
     End Sub
 
-    Private Sub frmEconomicModel_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmInvestorHub_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
 
         chCashComp.Series.Clear()
         chCashComp.Dispose()               ' release its resources
@@ -967,7 +967,7 @@ Public Class frmInvestorHub
     ''' <summary>
     ''' Async so that each Await below lets the UI thread repaint the chart between batches.
     ''' </summary>
-    Private Async Sub RunMonteCarlo_Click()
+    Private Async Sub RunMonteCarlo()
 
         'clear old chart areas
         chartMC.ChartAreas.Clear()
