@@ -485,13 +485,12 @@ Public Class frmInvestorHub
 
         ' --- Fill years 1..N ---
         For year As Integer = 1 To dgvCashflow.Columns.Count - 1
-            Dim yIndex As Integer = year
 
             ' Revenue “adoption” factor
-            Dim revFactor As Double = GetRampFactor(yIndex, revStartPct, revFullYear)
+            Dim revFactor As Double = GetRampFactor(year, revStartPct, revFullYear)
 
             ' Expenses “build factor” (if not specified, mirror revenue ramp (excluding zero))
-            Dim expFactor As Double = GetRampFactor(yIndex, expStartPct, expFullYear)
+            Dim expFactor As Double = GetRampFactor(year, expStartPct, expFullYear)
             ' The expense factor is 0 only in year 1 with a 0% start and a full year above 1. For
             ' example, with expense start 0 and full year 3, year 1 expenses follow the revenue
             ' factor.
