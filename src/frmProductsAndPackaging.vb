@@ -154,7 +154,7 @@ Public Class frmProductsAndPackaging
         Dim ctx = CType(sender, ToolStripItem).Owner
         ' Both grids share one menu, so SourceControl is what tells us which grid the right-click
         ' came from.
-        Dim grid = CType(DirectCast(CType(ctx, ContextMenuStrip).SourceControl, DataGridView), DataGridView)
+        Dim grid = DirectCast(CType(ctx, ContextMenuStrip).SourceControl, DataGridView)
         ' SelectedRows counts only rows selected whole, for example through the row header.
         ' Selecting cells alone deletes nothing.
         If grid.SelectedRows.Count = 0 Then Return
