@@ -383,12 +383,12 @@ Public Class frmProductsAndPackaging
                         ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
                         Dim added As Integer = 0 : ProductsGrid.AllowUserToAddRows = False
                         For r As Integer = startRow To lastRow
-                            Dim who As String = ws.Cell(r, c1).GetString().Trim()
+                            Dim name As String = ws.Cell(r, c1).GetString().Trim()
                             ' Rows with a blank name are skipped and not counted in the import total.
-                            If who = "" Then Continue For
+                            If name = "" Then Continue For
 
                             Dim pl As New ProductLine With {
-                                .ProductName = who
+                                .ProductName = name
                             }
 
                             If c2 >= 1 Then
@@ -541,11 +541,11 @@ Public Class frmProductsAndPackaging
                         ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
                         Dim added As Integer = 0 : PackagingGrid.AllowUserToAddRows = False
                         For r As Integer = startRow To lastRow
-                            Dim who As String = ws.Cell(r, c1).GetString().Trim()
-                            If who = "" Then Continue For
+                            Dim name As String = ws.Cell(r, c1).GetString().Trim()
+                            If name = "" Then Continue For
 
                             Dim pl As New PackagingLine With {
-                                .PackagingName = who
+                                .PackagingName = name
                             }
 
                             If c2 >= 1 Then
