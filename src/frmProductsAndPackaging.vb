@@ -357,12 +357,12 @@ Public Class frmProductsAndPackaging
                         ' The data starts on the row after the first used row, which is taken as the
                         ' header row. With a header in row 2 and the last used row at 10, rows 3 to 10
                         ' are read.
-                        Dim firstDataRow As IXLRow = ws.FirstRowUsed()
-                        Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
+                        Dim firstRowUsed As IXLRow = ws.FirstRowUsed()
+                        Dim headerRowNum As Integer = If(firstRowUsed IsNot Nothing, firstRowUsed.RowNumber(), 1)
 
                         Dim startRow As Integer = headerRowNum + 1
-                        Dim lastDataRow As IXLRow = ws.LastRowUsed()
-                        Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
+                        Dim lastRowUsed As IXLRow = ws.LastRowUsed()
+                        Dim lastRow As Integer = If(lastRowUsed IsNot Nothing, lastRowUsed.RowNumber(), headerRowNum)
 
                         If lastRow < startRow Then
                             MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -519,12 +519,12 @@ Public Class frmProductsAndPackaging
                             Return
                         End If
 
-                        Dim firstDataRow As IXLRow = ws.FirstRowUsed()
-                        Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
+                        Dim firstRowUsed As IXLRow = ws.FirstRowUsed()
+                        Dim headerRowNum As Integer = If(firstRowUsed IsNot Nothing, firstRowUsed.RowNumber(), 1)
 
                         Dim startRow As Integer = headerRowNum + 1
-                        Dim lastDataRow As IXLRow = ws.LastRowUsed()
-                        Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
+                        Dim lastRowUsed As IXLRow = ws.LastRowUsed()
+                        Dim lastRow As Integer = If(lastRowUsed IsNot Nothing, lastRowUsed.RowNumber(), headerRowNum)
 
                         If lastRow < startRow Then
                             MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
