@@ -6,7 +6,7 @@ Imports System.IO
 
 Public Class frmProductsAndPackaging
 
-    Private ctxProductsMatrix As ContextMenuStrip
+    Private ctxGrids As ContextMenuStrip
 
 
     ''' <summary>
@@ -23,20 +23,20 @@ Public Class frmProductsAndPackaging
 
     Private Sub frmProductsAndPackaging_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Build context menu once
-        If ctxProductsMatrix Is Nothing Then
-            ctxProductsMatrix = New ContextMenuStrip()
+        If ctxGrids Is Nothing Then
+            ctxGrids = New ContextMenuStrip()
 
             Dim miDelete As New ToolStripMenuItem("Delete Row(s)")
 
             AddHandler miDelete.Click, AddressOf DeleteRows
 
 
-            ctxProductsMatrix.Items.Add(miDelete)
+            ctxGrids.Items.Add(miDelete)
         End If
 
         ' Attach to both optional grids
-        ProductsGrid.ContextMenuStrip = ctxProductsMatrix
-        PackagingGrid.ContextMenuStrip = ctxProductsMatrix
+        ProductsGrid.ContextMenuStrip = ctxGrids
+        PackagingGrid.ContextMenuStrip = ctxGrids
 
 
         ' Initialize optional lists if needed
