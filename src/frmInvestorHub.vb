@@ -485,13 +485,12 @@ Public Class frmInvestorHub
 
         ' --- Fill years 1..N ---
         For year As Integer = 1 To dgvCashflow.Columns.Count - 1
-            Dim yIndex As Integer = year
 
             ' Revenue “adoption” factor
-            Dim revFactor As Double = GetRampFactor(yIndex, revStartPct, revFullYear)
+            Dim revFactor As Double = GetRampFactor(year, revStartPct, revFullYear)
 
             ' Expenses “build factor” (if not specified, mirror revenue ramp (excluding zero))
-            Dim expFactor As Double = GetRampFactor(yIndex, expStartPct, expFullYear)
+            Dim expFactor As Double = GetRampFactor(year, expStartPct, expFullYear)
             ' The expense factor is 0 only in year 1 with a 0% start and a full year above 1. For
             ' example, with expense start 0 and full year 3, year 1 expenses follow the revenue
             ' factor.
@@ -703,7 +702,7 @@ Public Class frmInvestorHub
         cell.Value = d   ' store as Double; the grid already sets N0 formatting
     End Sub
 
-    Private Sub txtBeginningCash_TextChanged(sender As Object, e As EventArgs) _
+    Private Sub txtFundRaising_TextChanged(sender As Object, e As EventArgs) _
     Handles txtFundRaising.TextChanged
         ' Also fires while InitializeComponent sets the text, before the grid has columns.
         If dgvCashflow.Columns.Count = 0 Then Exit Sub
@@ -908,7 +907,7 @@ Public Class frmInvestorHub
 
 
     Private Sub btnRunMC_Click(sender As Object, e As EventArgs) Handles btnRunMC.Click
-        RunMonteCarlo_Click()
+        RunMonteCarlo()
     End Sub
 
     ''' <summary>
@@ -947,7 +946,7 @@ Public Class frmInvestorHub
                         MessageBoxIcon.Information)
     End Sub
 
-    Private Sub frmEconomicModel_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmInvestorHub_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
 
         chCashComp.Series.Clear()
         chCashComp.Dispose()               ' release its resources
@@ -967,7 +966,7 @@ Public Class frmInvestorHub
     ''' <summary>
     ''' Async so that each Await below lets the UI thread repaint the chart between batches.
     ''' </summary>
-    Private Async Sub RunMonteCarlo_Click()
+    Private Async Sub RunMonteCarlo()
 
         'clear old chart areas
         chartMC.ChartAreas.Clear()

@@ -6,7 +6,7 @@ Imports System.IO
 
 Public Class frmProductsAndPackaging
 
-    Private ctxProductsMatrix As ContextMenuStrip
+    Private ctxGrids As ContextMenuStrip
 
 
     ''' <summary>
@@ -23,20 +23,20 @@ Public Class frmProductsAndPackaging
 
     Private Sub frmProductsAndPackaging_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Build context menu once
-        If ctxProductsMatrix Is Nothing Then
-            ctxProductsMatrix = New ContextMenuStrip()
+        If ctxGrids Is Nothing Then
+            ctxGrids = New ContextMenuStrip()
 
             Dim miDelete As New ToolStripMenuItem("Delete Row(s)")
 
             AddHandler miDelete.Click, AddressOf DeleteRows
 
 
-            ctxProductsMatrix.Items.Add(miDelete)
+            ctxGrids.Items.Add(miDelete)
         End If
 
         ' Attach to both optional grids
-        ProductsGrid.ContextMenuStrip = ctxProductsMatrix
-        PackagingGrid.ContextMenuStrip = ctxProductsMatrix
+        ProductsGrid.ContextMenuStrip = ctxGrids
+        PackagingGrid.ContextMenuStrip = ctxGrids
 
 
         ' Initialize optional lists if needed
@@ -154,7 +154,7 @@ Public Class frmProductsAndPackaging
         Dim ctx = CType(sender, ToolStripItem).Owner
         ' Both grids share one menu, so SourceControl is what tells us which grid the right-click
         ' came from.
-        Dim grid = CType(DirectCast(CType(ctx, ContextMenuStrip).SourceControl, DataGridView), DataGridView)
+        Dim grid = DirectCast(CType(ctx, ContextMenuStrip).SourceControl, DataGridView)
         ' SelectedRows counts only rows selected whole, for example through the row header.
         ' Selecting cells alone deletes nothing.
         If grid.SelectedRows.Count = 0 Then Return
@@ -357,12 +357,12 @@ Public Class frmProductsAndPackaging
                         ' The data starts on the row after the first used row, which is taken as the
                         ' header row. With a header in row 2 and the last used row at 10, rows 3 to 10
                         ' are read.
-                        Dim firstDataRow As IXLRow = ws.FirstRowUsed()
-                        Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
+                        Dim firstRowUsed As IXLRow = ws.FirstRowUsed()
+                        Dim headerRowNum As Integer = If(firstRowUsed IsNot Nothing, firstRowUsed.RowNumber(), 1)
 
                         Dim startRow As Integer = headerRowNum + 1
-                        Dim lastDataRow As IXLRow = ws.LastRowUsed()
-                        Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
+                        Dim lastRowUsed As IXLRow = ws.LastRowUsed()
+                        Dim lastRow As Integer = If(lastRowUsed IsNot Nothing, lastRowUsed.RowNumber(), headerRowNum)
 
                         If lastRow < startRow Then
                             MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -383,12 +383,12 @@ Public Class frmProductsAndPackaging
                         ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
                         Dim added As Integer = 0 : ProductsGrid.AllowUserToAddRows = False
                         For r As Integer = startRow To lastRow
-                            Dim who As String = ws.Cell(r, c1).GetString().Trim()
+                            Dim name As String = ws.Cell(r, c1).GetString().Trim()
                             ' Rows with a blank name are skipped and not counted in the import total.
-                            If who = "" Then Continue For
+                            If name = "" Then Continue For
 
                             Dim pl As New ProductLine With {
-                                .ProductName = who
+                                .ProductName = name
                             }
 
                             If c2 >= 1 Then
@@ -519,12 +519,12 @@ Public Class frmProductsAndPackaging
                             Return
                         End If
 
-                        Dim firstDataRow As IXLRow = ws.FirstRowUsed()
-                        Dim headerRowNum As Integer = If(firstDataRow IsNot Nothing, firstDataRow.RowNumber(), 1)
+                        Dim firstRowUsed As IXLRow = ws.FirstRowUsed()
+                        Dim headerRowNum As Integer = If(firstRowUsed IsNot Nothing, firstRowUsed.RowNumber(), 1)
 
                         Dim startRow As Integer = headerRowNum + 1
-                        Dim lastDataRow As IXLRow = ws.LastRowUsed()
-                        Dim lastRow As Integer = If(lastDataRow IsNot Nothing, lastDataRow.RowNumber(), headerRowNum)
+                        Dim lastRowUsed As IXLRow = ws.LastRowUsed()
+                        Dim lastRow As Integer = If(lastRowUsed IsNot Nothing, lastRowUsed.RowNumber(), headerRowNum)
 
                         If lastRow < startRow Then
                             MessageBox.Show("No data rows found.", "Import", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -541,11 +541,11 @@ Public Class frmProductsAndPackaging
                         ' Under Mono, a first line added beneath the new-row placeholder also adds a blank line.
                         Dim added As Integer = 0 : PackagingGrid.AllowUserToAddRows = False
                         For r As Integer = startRow To lastRow
-                            Dim who As String = ws.Cell(r, c1).GetString().Trim()
-                            If who = "" Then Continue For
+                            Dim name As String = ws.Cell(r, c1).GetString().Trim()
+                            If name = "" Then Continue For
 
                             Dim pl As New PackagingLine With {
-                                .PackagingName = who
+                                .PackagingName = name
                             }
 
                             If c2 >= 1 Then
