@@ -41,7 +41,7 @@ Partial Public Class Form1
     Private flpChemical As FlowLayoutPanel
     Private flpPharma As FlowLayoutPanel
     Private showByCategory As Boolean
-    Private btnSortTuggle As Button
+    Private btnSortToggle As Button
     Public Shared UnitOpLibrary As Dictionary(Of String, UnitOperation)
 
     Friend WithEvents pnlUnitOperations As Panel
@@ -106,7 +106,7 @@ Partial Public Class Form1
         .TextAlign = ContentAlignment.MiddleCenter
             }
 
-        btnSortTuggle = New Button With {
+        btnSortToggle = New Button With {
             .Text = "Show by Category",
             .Font = New Font("Segoe UI", 8),
             .Dock = DockStyle.Top,
@@ -116,10 +116,10 @@ Partial Public Class Form1
         ' Docking is laid out in reverse order of addition. Adding the Fill tab first and the
         ' header last puts the header at the very top, the button under it, and the tabs in the
         ' remaining space.
-        pnlUnitOperations.Controls.Add(btnSortTuggle)
+        pnlUnitOperations.Controls.Add(btnSortToggle)
         pnlUnitOperations.Controls.Add(lblHeader)
 
-        AddHandler btnSortTuggle.Click, AddressOf btnSortTuggle_Click
+        AddHandler btnSortToggle.Click, AddressOf btnSortToggle_Click
 
         Dim tabFood As New TabPage("  Food ")
         Dim tabChemical As New TabPage(" Chemical ")
@@ -138,10 +138,10 @@ Partial Public Class Form1
         LoadUnitOperationTiles()
     End Sub
 
-    Private Sub btnSortTuggle_Click()
+    Private Sub btnSortToggle_Click()
         ' Toggling rebuilds every tile in all three panels.
         showByCategory = Not showByCategory
-        btnSortTuggle.Text = If(showByCategory, "Show A→Z", "Show by Category")
+        btnSortToggle.Text = If(showByCategory, "Show A→Z", "Show by Category")
         LoadUnitOperationTiles()
     End Sub
 
