@@ -634,7 +634,7 @@ Partial Public Class Form1
         ' Decide if this block is editable
         If unit.Operation = IngredientsOperation Then
             ' Ingredients and Products are edited in dialogs instead of the property grid.
-            ShowPIngredientsDialog() ' Open popup, update block properties, then redraw
+            ShowIngredientsDialog() ' Open popup, update block properties, then redraw
             propGrid.Visible = False
         ElseIf unit.Operation = ProductsOperation Then
             ShowProductDialog() ' Open popup, update block properties, then redraw

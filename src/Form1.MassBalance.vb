@@ -132,7 +132,7 @@ Partial Public Class Form1
             End If
         End Using
     End Sub
-    Private Sub ShowPIngredientsDialog()
+    Private Sub ShowIngredientsDialog()
         Using frm As New frmIngredients()
             ' New list, so row changes reach ingredientProps only on OK.
             frm.IngredientLines = New BindingList(Of IngredientLine)(If(
