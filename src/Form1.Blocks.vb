@@ -12,7 +12,7 @@ Partial Public Class Form1
     Friend WithEvents lblPnLTitle As Label
 
     ' === Key Form prperties Descritpion change and selectedItemSubitem change monitoring
-    Friend WithEvents lblPropertiesDescrition As Label
+    Friend WithEvents lblPropertiesDescription As Label
     Friend WithEvents propGrid As PropertyGrid
 
     ' === Array of Unit Blocks ===
@@ -432,7 +432,7 @@ Partial Public Class Form1
         ' them.
         If e.NewSelection IsNot Nothing AndAlso Not e.NewSelection.GridItemType = GridItemType.Category Then
 
-            lblPropertiesDescrition.Text = e.NewSelection.PropertyDescriptor.DisplayName & ":" & vbCrLf & e.NewSelection.PropertyDescriptor.Description
+            lblPropertiesDescription.Text = e.NewSelection.PropertyDescriptor.DisplayName & ":" & vbCrLf & e.NewSelection.PropertyDescriptor.Description
         End If
     End Sub
 

@@ -84,7 +84,7 @@ Partial Class Form1
         lblFinance = New Label()
         pnlProperties = New Panel()
         propGrid = New PropertyGrid()
-        lblPropertiesDescrition = New Label()
+        lblPropertiesDescription = New Label()
         lblPropsTitle = New Label()
         lblProps = New Label()
         pnlBFDiagram = New Panel()
@@ -611,7 +611,7 @@ Partial Class Form1
         pnlProperties.AutoScroll = True
         pnlProperties.BackColor = Color.WhiteSmoke
         pnlProperties.Controls.Add(propGrid)
-        pnlProperties.Controls.Add(lblPropertiesDescrition)
+        pnlProperties.Controls.Add(lblPropertiesDescription)
         pnlProperties.Controls.Add(lblPropsTitle)
         pnlProperties.Controls.Add(lblProps)
         pnlProperties.Dock = DockStyle.Right
@@ -633,15 +633,15 @@ Partial Class Form1
         propGrid.TabIndex = 4
         propGrid.ToolbarVisible = False
         ' 
-        ' lblPropertiesDescrition
+        ' lblPropertiesDescription
         ' 
-        lblPropertiesDescrition.BorderStyle = BorderStyle.Fixed3D
-        lblPropertiesDescrition.Dock = DockStyle.Bottom
-        lblPropertiesDescrition.Location = New Point(5, 677)
-        lblPropertiesDescrition.Name = "lblPropertiesDescrition"
-        lblPropertiesDescrition.Size = New Size(190, 105)
-        lblPropertiesDescrition.TabIndex = 3
-        lblPropertiesDescrition.Text = "Label1"
+        lblPropertiesDescription.BorderStyle = BorderStyle.Fixed3D
+        lblPropertiesDescription.Dock = DockStyle.Bottom
+        lblPropertiesDescription.Location = New Point(5, 677)
+        lblPropertiesDescription.Name = "lblPropertiesDescription"
+        lblPropertiesDescription.Size = New Size(190, 105)
+        lblPropertiesDescription.TabIndex = 3
+        lblPropertiesDescription.Text = "Label1"
         ' 
         ' lblPropsTitle
         ' 
