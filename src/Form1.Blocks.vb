@@ -92,11 +92,11 @@ Partial Public Class Form1
             g.DrawString(ranked(i).IngredientName, fontName, Brushes.Black, New RectangleF(rect.X, rect.Y + 5, rect.Width, 20), format)
             ' Percent and tonnage share one rectangle, left- and right-aligned, so they sit on the
             ' same line.
-            Dim rectToHoldStringabc As New RectangleF(rect.X + 4, rect.Y + 28, rect.Width - 8, 18)
+            Dim rectDetails As New RectangleF(rect.X + 4, rect.Y + 28, rect.Width - 8, 18)
             format.Alignment = StringAlignment.Near
-            g.DrawString($" {ranked(i).IngredientPercent:0.0}%", fontNormal, Brushes.Black, rectToHoldStringabc, format)
+            g.DrawString($" {ranked(i).IngredientPercent:0.0}%", fontNormal, Brushes.Black, rectDetails, format)
             format.Alignment = StringAlignment.Far
-            g.DrawString($"{tons:0,0}t", fontNormal, Brushes.Black, rectToHoldStringabc, format)
+            g.DrawString($"{tons:0,0}t", fontNormal, Brushes.Black, rectDetails, format)
             fontName.Dispose()
             fontNormal.Dispose()
             format.Dispose()
@@ -132,7 +132,7 @@ Partial Public Class Form1
         ' 1,000,000 t/hr is a starting value that any real throughput undercuts. Only the blocks
         ' between the first and the last are checked.
         Dim lowestThroughput As Double = 1000000
-        Dim buttleneckBlockIndex As Integer
+        Dim bottleneckBlockIndex As Integer
         For i As Integer = 1 To blocks.Count - 2
             Dim block As PictureBox = blocks(i)
             Dim unit As UnitProps = TryCast(block.Tag, UnitProps)
@@ -140,7 +140,7 @@ Partial Public Class Form1
             If lowestThroughput > unit.EquipmentThroughput Then
                 lowestThroughput = unit.EquipmentThroughput
                 ' The stored number is one-based, to match the "n." label drawn on each block.
-                buttleneckBlockIndex = i + 1
+                bottleneckBlockIndex = i + 1
             End If
         Next
 
@@ -156,7 +156,7 @@ Partial Public Class Form1
 
 
             'If ask user to add process through put.
-            Dim dr As DialogResult = MessageBox.Show($"You have reached the maximum capacity for this process as Block {buttleneckBlockIndex} is a buttleneck." & vbCrLf &
+            Dim dr As DialogResult = MessageBox.Show($"You have reached the maximum capacity for this process as Block {bottleneckBlockIndex} is a buttleneck." & vbCrLf &
                     $"Max capacity is {maxCapacity} ton" & vbCrLf &
                     "Do you want to allow addition of more machines for blocks that reach 100% capacity?" & vbCrLf &
                     $"If you select No, Annual Production Volume will be capped at {maxCapacity} ton",
@@ -377,13 +377,13 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub PnlDiagramScroll_Resize(sender As Object, e As EventArgs) Handles pnlBFDiagram.Resize
-        Dim NewPnLTopPositiion = pnlDiagramHeader.Bottom + 5
+    Private Sub PnlBFDiagram_Resize(sender As Object, e As EventArgs) Handles pnlBFDiagram.Resize
+        Dim canvasTop = pnlDiagramHeader.Bottom + 5
 
 
         ' Room is left for a vertical scrollbar plus 4 px, and the width never goes below zero.
         pnlDiagramCanvas.Width = Math.Max(0, pnlBFDiagram.ClientSize.Width - SystemInformation.VerticalScrollBarWidth - 4)
-        pnlDiagramCanvas.Location = New Point(0, NewPnLTopPositiion)
+        pnlDiagramCanvas.Location = New Point(0, canvasTop)
         ' Size is set before RepositionBlocks because that method centers blocks on the new width.
         EnsureCanvasMinSize()
         RepositionBlocks()
