@@ -29,7 +29,7 @@ Partial Public Class Form1
         Dim ingIndex = FindBlockIndexByOperation(IngredientsOperation)
         If ingIndex = -1 Then
             ' Not found: create and insert at index 0
-            Dim ingPic = CreateBlock("Ingredients", 1)
+            Dim ingPic = CreateBlock(IngredientsOperation, 1)
             pnlDiagramCanvas.Controls.Add(ingPic)
             blocks.Insert(0, ingPic)
         ElseIf ingIndex <> 0 Then
@@ -43,7 +43,7 @@ Partial Public Class Form1
         Dim prodIndex = FindBlockIndexByOperation(ProductsOperation)
         If prodIndex = -1 Then
             ' Not found: create and add to end
-            Dim prodPic = CreateBlock("Products", blocks.Count + 1)
+            Dim prodPic = CreateBlock(ProductsOperation, blocks.Count + 1)
             pnlDiagramCanvas.Controls.Add(prodPic)
             blocks.Add(prodPic)
         ElseIf prodIndex <> blocks.Count - 1 Then
