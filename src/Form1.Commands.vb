@@ -463,8 +463,8 @@ Partial Public Class Form1
         If Not HasData() Then Exit Sub
 
         ' Perform your unit operations analysis
-        Using analyzePnLForm As New frmAnalyzeBlocks()
-            analyzePnLForm.ShowDialog()
+        Using analyzeBlocksForm As New frmAnalyzeBlocks()
+            analyzeBlocksForm.ShowDialog()
         End Using
     End Sub
 
@@ -561,8 +561,8 @@ Partial Public Class Form1
         If Not HasData() Then Exit Sub
 
         ' Show the inflation analysis
-        Using equipmentInflation As New frmInflation()
-            equipmentInflation.ShowDialog()
+        Using inflationForm As New frmInflation()
+            inflationForm.ShowDialog()
         End Using
 
     End Sub
