@@ -295,8 +295,8 @@ Partial Public Class Form1
             Exit Sub
         End If
         ' Using disposes the modal form once it closes, so each click builds a fresh one.
-        Using pl As New frmInvestorHub
-            pl.ShowDialog()
+        Using investorHubForm As New frmInvestorHub
+            investorHubForm.ShowDialog()
         End Using
     End Sub
 
