@@ -22,7 +22,7 @@ Partial Public Class Form1
              Color.DarkGreen, Color.Green, True, $"The total income generated from the sale of finished products, {vbCrLf}calculated as sales volume multiplied by unit selling price, before deducting any costs or expenses.")
         ' Detail rows appear only when PnLDetailsStatus is on. Each category key below must match
         ' the category string passed to AddExpense exactly, or its items are never listed.
-        If PnLDetailsStatus AndAlso PnLDetailsStatus Then
+        If PnLDetailsStatus Then
             If CategoryExpenses.ContainsKey("Revenue") Then
                 ' AsEnumerable makes this the LINQ Reverse, which yields a new sequence and leaves
                 ' the stored list in its original order. List(Of T).Reverse would reverse it in
