@@ -225,56 +225,56 @@ Partial Public Class Form1
             Dim props = TryCast(blocks(i).Tag, UnitProps)
             If props IsNot Nothing Then
                 Dim sum As Double = 0
-                Dim temp2 As String
+                Dim percentText As String
 
                 'Convert input for product 1 to double
-                temp2 = props.Product1_Percent
-                Dim total As Double = 0
+                percentText = props.Product1_Percent
+                Dim parsed As Double = 0
                 ' TryParse acts only as a gate. Blank or non-numeric entries are skipped, so they
                 ' count as zero toward the total.
-                If Double.TryParse(temp2, total) Then
+                If Double.TryParse(percentText, parsed) Then
                     sum += props.Product1_Percent
                 End If
 
                 'Convert input for product 2 to double
-                temp2 = props.Product2_Percent
-                total = 0
-                If Double.TryParse(temp2, total) Then
+                percentText = props.Product2_Percent
+                parsed = 0
+                If Double.TryParse(percentText, parsed) Then
                     sum += props.Product2_Percent
                 End If
 
                 'Convert input for product 3 to double
-                temp2 = props.Product3_Percent
-                total = 0
-                If Double.TryParse(temp2, total) Then
+                percentText = props.Product3_Percent
+                parsed = 0
+                If Double.TryParse(percentText, parsed) Then
                     sum += props.Product3_Percent
                 End If
 
                 'Convert input for waste to double
-                temp2 = props.WasteDry_Percent
-                total = 0
-                If Double.TryParse(temp2, total) Then
+                percentText = props.WasteDry_Percent
+                parsed = 0
+                If Double.TryParse(percentText, parsed) Then
                     sum += props.WasteDry_Percent
                 End If
 
                 'Convert input for wet waste to double
-                temp2 = props.WasteWet_Percent
-                total = 0
-                If Double.TryParse(temp2, total) Then
+                percentText = props.WasteWet_Percent
+                parsed = 0
+                If Double.TryParse(percentText, parsed) Then
                     sum += props.WasteWet_Percent
                 End If
 
                 'Convert input for water out to double
-                temp2 = props.WaterOut_Percent
-                total = 0
-                If Double.TryParse(temp2, total) Then
+                percentText = props.WaterOut_Percent
+                parsed = 0
+                If Double.TryParse(percentText, parsed) Then
                     sum += props.WaterOut_Percent
                 End If
 
                 'Convert input for material to next to double
-                temp2 = props.MaterialToNext_Percent
-                total = 0
-                If Double.TryParse(temp2, total) Then
+                percentText = props.MaterialToNext_Percent
+                parsed = 0
+                If Double.TryParse(percentText, parsed) Then
                     sum += props.MaterialToNext_Percent
                 End If
 
