@@ -450,13 +450,13 @@ Partial Public Class Form1
                 outTexts.Add(Tuple.Create(FormatArrowLabel(unit.WaterOut_Name, unit.WaterOut_Percent, TotalWaterOutVolume(i), textStream), Brushes.Red))
             End If
             If Not String.IsNullOrWhiteSpace(unit.Product1_Name) Then
-                outTexts.Add(Tuple.Create(FormatArrowLabel(unit.Product1_Name, unit.Product1_Percent, TotalProduct1Volume(i), textStream), CType(Brushes.DarkBlue, Brush)))
+                outTexts.Add(Tuple.Create(FormatArrowLabel(unit.Product1_Name, unit.Product1_Percent, TotalProduct1Volume(i), textStream), Brushes.DarkBlue))
             End If
             If Not String.IsNullOrWhiteSpace(unit.Product2_Name) Then
-                outTexts.Add(Tuple.Create(FormatArrowLabel(unit.Product2_Name, unit.Product2_Percent, TotalProduct2Volume(i), textStream), CType(Brushes.DarkBlue, Brush)))
+                outTexts.Add(Tuple.Create(FormatArrowLabel(unit.Product2_Name, unit.Product2_Percent, TotalProduct2Volume(i), textStream), Brushes.DarkBlue))
             End If
             If Not String.IsNullOrWhiteSpace(unit.Product3_Name) Then
-                outTexts.Add(Tuple.Create(FormatArrowLabel(unit.Product3_Name, unit.Product3_Percent, TotalProduct3Volume(i), textStream), CType(Brushes.DarkBlue, Brush)))
+                outTexts.Add(Tuple.Create(FormatArrowLabel(unit.Product3_Name, unit.Product3_Percent, TotalProduct3Volume(i), textStream), Brushes.DarkBlue))
             End If
 
             If outTexts.Count > 0 Then
