@@ -300,9 +300,8 @@ Partial Public Class Form1
 
         'Calculate Labor Hours and Material Loss
         Dim LaborHrs As Integer
-        ' Full scheduled hours without PercentYield, unlike AvailableProductionHours. CInt rounds
-        ' the product.
-        LaborHrs = CInt(processProps.WorkingDays * processProps.NumberOfShifts * 8)
+        ' Full scheduled hours without PercentYield, unlike AvailableProductionHours.
+        LaborHrs = processProps.WorkingDays * processProps.NumberOfShifts * 8
         'Ingredients
         For Each I In ingredientProps.IngredientLine
             'F. Start-up and Shutdown Rows
