@@ -192,18 +192,18 @@ Partial Public Class Form1
             P = DirectCast(blocks(i).Tag, UnitProps)
             'Total feed coming to this product and the direction go
             Dim PTF As Double
-            Dim PNumber As Integer
+            Dim EquipmentHours As Integer
             Dim PCapacity As Double
             'Feed coming to this product and the direction go
             'The feed coming from is always - 1 block while the direction depends on leading % = rout1 (100 may be wash is separate, it will reduce ther feed)
             PTF = TotalMaterialToNext(i) / P.MaterialToNext_Percent * 100
             ' Equipment hours from the final annual volume, not from this step's feed. CInt rounds
             ' to the nearest integer, with ties going to even.
-            PNumber = CInt(AnnualProductionVolume / P.EquipmentThroughput)
-            PCapacity = PNumber
+            EquipmentHours = CInt(AnnualProductionVolume / P.EquipmentThroughput)
+            PCapacity = EquipmentHours
             ''NOTE - i have not modified Capacity for shutdown
-            NumberOfUnits(i) = CInt(Math.Ceiling(PNumber / AvailableProductionHours))
-            Utilization(i) = PNumber / (NumberOfUnits(i) * AvailableProductionHours)
+            NumberOfUnits(i) = CInt(Math.Ceiling(EquipmentHours / AvailableProductionHours))
+            Utilization(i) = EquipmentHours / (NumberOfUnits(i) * AvailableProductionHours)
             TotalProduct1Volume(i) = PTF * P.Product1_Percent / 100
             TotalProduct2Volume(i) = PTF * P.Product2_Percent / 100
             TotalProduct3Volume(i) = PTF * P.Product3_Percent / 100
@@ -305,11 +305,11 @@ Partial Public Class Form1
         'Ingredients
         For Each I In ingredientProps.IngredientLine
             'F. Start-up and Shutdown Rows
-            Dim TotalQ1 As Double ' Total ingredient, packaging, etc. lost to startup/shutdown
+            Dim IngredientTons As Double ' Total ingredient, packaging, etc. lost to startup/shutdown
             ' Listed ingredients are costed on the feed into the first process step and shown as
             ' step 1.
-            TotalQ1 = I.IngredientPercent * TotalMaterialToNext(0) / 100
-            AddExpense(IngredientsOperation, I.IngredientName, TotalQ1 * I.IngredientCost, IngredientsOperation, 1)
+            IngredientTons = I.IngredientPercent * TotalMaterialToNext(0) / 100
+            AddExpense(IngredientsOperation, I.IngredientName, IngredientTons * I.IngredientCost, IngredientsOperation, 1)
         Next
         ' Taken before the startup and cleaning lines are added, so the material loss percentage
         ' applies only to ingredient costs from the steps and the ingredient list.
@@ -362,10 +362,10 @@ Partial Public Class Form1
         End If
         'Packaging Materials, not assumed to be same capacity as Product 
         For Each P In packagingProps.PackagingLines
-            Dim QQ1 As Double
-            QQ1 = P.PackagingUsage * P.PackagingCost
-            If QQ1 > 0 Then
-                AddExpense("Packaging", P.PackagingName, QQ1 * AnnualProductionVolume, "Packaging", Nothing)
+            Dim PackagingCostPerTon As Double
+            PackagingCostPerTon = P.PackagingUsage * P.PackagingCost
+            If PackagingCostPerTon > 0 Then
+                AddExpense("Packaging", P.PackagingName, PackagingCostPerTon * AnnualProductionVolume, "Packaging", Nothing)
             End If
         Next
         'Depreciation for other machinery not identified here
