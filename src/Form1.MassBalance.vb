@@ -304,7 +304,7 @@ Partial Public Class Form1
         LaborHrs = processProps.WorkingDays * processProps.NumberOfShifts * 8
         'Ingredients
         For Each I In ingredientProps.IngredientLine
-            'F. Start-up and Shutdown Rows
+            'Start-up and Shutdown Rows
             Dim IngredientTons As Double ' Total ingredient, packaging, etc. lost to startup/shutdown
             ' Listed ingredients are costed on the feed into the first process step and shown as
             ' step 1.
