@@ -29,7 +29,7 @@ Partial Public Class Form1
         Dim ingIndex = FindBlockIndexByOperation(IngredientsOperation)
         If ingIndex = -1 Then
             ' Not found: create and insert at index 0
-            Dim ingPic = CreateBlock("Ingredients", 1)
+            Dim ingPic = CreateBlock(IngredientsOperation, 1)
             pnlDiagramCanvas.Controls.Add(ingPic)
             blocks.Insert(0, ingPic)
         ElseIf ingIndex <> 0 Then
@@ -43,7 +43,7 @@ Partial Public Class Form1
         Dim prodIndex = FindBlockIndexByOperation(ProductsOperation)
         If prodIndex = -1 Then
             ' Not found: create and add to end
-            Dim prodPic = CreateBlock("Products", blocks.Count + 1)
+            Dim prodPic = CreateBlock(ProductsOperation, blocks.Count + 1)
             pnlDiagramCanvas.Controls.Add(prodPic)
             blocks.Add(prodPic)
         ElseIf prodIndex <> blocks.Count - 1 Then
@@ -463,8 +463,8 @@ Partial Public Class Form1
         If Not HasData() Then Exit Sub
 
         ' Perform your unit operations analysis
-        Using analyzePnLForm As New frmAnalyzeBlocks()
-            analyzePnLForm.ShowDialog()
+        Using analyzeBlocksForm As New frmAnalyzeBlocks()
+            analyzeBlocksForm.ShowDialog()
         End Using
     End Sub
 
@@ -561,8 +561,8 @@ Partial Public Class Form1
         If Not HasData() Then Exit Sub
 
         ' Show the inflation analysis
-        Using equipmentInflation As New frmInflation()
-            equipmentInflation.ShowDialog()
+        Using inflationForm As New frmInflation()
+            inflationForm.ShowDialog()
         End Using
 
     End Sub
