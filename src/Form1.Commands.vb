@@ -600,7 +600,7 @@ Partial Public Class Form1
             ' Define the path for temp file
             Dim tempPath As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "PnLExplained.pdf")
             ' Write the embedded PDF bytes to the temp file
-            System.IO.File.WriteAllBytes(tempPath, My.Resources.PnLExpalined)
+            System.IO.File.WriteAllBytes(tempPath, My.Resources.PnLExplained)
 
             ' Open the PDF using the default system application
             OfficeConnection.OpenDocument(tempPath)

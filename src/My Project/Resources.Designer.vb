@@ -269,9 +269,9 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend ReadOnly Property PnLExpalined() As Byte()
+        Friend ReadOnly Property PnLExplained() As Byte()
             Get
-                Dim obj As Object = ResourceManager.GetObject("PnLExpalined", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("PnLExplained", resourceCulture)
                 Return CType(obj, Byte())
             End Get
         End Property
