@@ -109,7 +109,7 @@ Public Class frmBFDDesigner
         cmbSecond.Text = "Machine and Available Hours"
     End Sub
 
-    Private Sub btnSceince_Click(sender As Object, e As EventArgs) Handles btnScience.Click
+    Private Sub btnScience_Click(sender As Object, e As EventArgs) Handles btnScience.Click
         cmbArrows.Text = "Percentage"
         cmbRight.Text = "Temperature In"
         cmbLeft.Text = "Temperature Out"
